@@ -40,9 +40,9 @@ Public Class frmFilterNames
                 ' characters widens the results again. Empty lines are dropped. For example, "ab"
                 ' keeps "Cabot" and "ABC".
                 For k As Integer = 0 To rtb.Lines.Count - 1
-                    If rtb.Lines.Item(k).Length > 0 Then
-                        If rtb.Lines.Item(k).ToLower.Contains(txtFilter.Text.ToLower) Then
-                            newtext += rtb.Lines.Item(k) + Environment.NewLine
+                    If rtb.Lines(k).Length > 0 Then
+                        If rtb.Lines(k).ToLower.Contains(txtFilter.Text.ToLower) Then
+                            newtext += rtb.Lines(k) + Environment.NewLine
                         End If
                     End If
                 Next

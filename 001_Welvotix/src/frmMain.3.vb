@@ -93,7 +93,6 @@ Partial Friend Class frmMain
         Dim DanceArray() As Integer
         Dim EntryDetails() As String
         Dim Index As Integer
-        Dim ProgDisplay As ProgressDisplay
         Dim SteelPlate As Boolean
         Dim Latin As Boolean
         Dim YearStarted As Integer

@@ -9,7 +9,7 @@ Public Class frmMain
     Inherits System.Windows.Forms.Form
     Implements Programs.IScannerUi
     Private _scanner As Programs.ScanController
-    Delegate Sub UpdateDGVDelegate(ByVal ParamArray data() As Programs.NetworkData)
+    Delegate Sub UpdateDGVDelegate(ByVal data() As Programs.NetworkData)
 
     Private Const BOX_MARGIN_LEFT As Int32 = 30  'Margin for allowance for white numbers
     Private Const BOX_MARGIN_RIGHT As Int32 = 10 'Margin for 115 marker on the X-Axis.

@@ -1,0 +1,63 @@
+Imports System.IO
+Imports System.Windows.Forms
+
+''' <summary>
+''' Puts Welvotix in the state its start leaves it in after the user chose demo mode (the licence
+''' check stays in force), with its folders and settings under this test run's own HOME, and
+''' answers the message boxes that a job shows.
+''' </summary>
+Public Module TestSetup
+
+    ''' <summary>Texts of the message boxes closed since the last StartDemo or Messages.Clear.</summary>
+    Public ReadOnly Messages As New List(Of String)
+    ''' <summary>What the next message boxes answer (Yes/OK by default): a queue of results.</summary>
+    Public ReadOnly Answers As New Queue(Of DialogResult)
+    Private WithEvents Closer As Timer
+
+    Public Sub StartDemo(Optional ByVal Edition As Integer = 2)
+        Welvotix.Subs.UnitTest = True
+        Welvotix.Subs.DemoMode = True
+        Welvotix.Subs.UserName = "Guest"
+        Welvotix.Subs.LicenceNumber = "Demonstration Mode"
+        Welvotix.Subs.Edition = Edition
+        Directory.CreateDirectory(Welvotix.Subs.EventsPath)
+        Directory.CreateDirectory(Welvotix.Subs.ResultsPath)
+        Welvotix.Subs.ResultsFolder = Welvotix.Subs.ResultsPath
+        Welvotix.Subs.EventFileName = ""
+        Welvotix.Subs.SetupEdition()
+        Welvotix.Subs.SetupDemoMode()
+        Welvotix.DatastoreRoutines.CreateDatastore()
+        Welvotix.DatastoreRoutines.ClearDatastore()
+        Welvotix.DatastoreRoutines.InitialiseOfficials(Nothing, Welvotix.Subs.MaxNoOfAdj)
+        Messages.Clear()
+        Answers.Clear()
+        If Closer Is Nothing Then
+            Closer = New Timer With {.Interval = 100}
+            Closer.Start()
+        End If
+    End Sub
+
+    ''' <summary>The program's main window, made and shown as the start does.</summary>
+    Public Function MainWindow() As Object
+        Dim Main = Welvotix.My.MyProject.Forms.frmMain
+        If Not Main.Visible Then
+            Main.Show()
+            Application.DoEvents()
+        End If
+        Return Main
+    End Function
+
+    ''' <summary>Closes the modal message boxes and dialogs of Mono's WinForms that a job opens.</summary>
+    Private Sub Closer_Tick(sender As Object, e As EventArgs) Handles Closer.Tick
+        For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Open.GetType.Name = "MessageBoxForm" Then
+                Dim TextField = Open.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Messages.Add(Open.Text & ": " & If(TextField Is Nothing, "", CStr(TextField.GetValue(Open))))
+                Dim Answer As DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Yes)
+                Open.DialogResult = Answer
+                Open.Close()
+            End If
+        Next
+    End Sub
+
+End Module
