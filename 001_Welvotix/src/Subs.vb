@@ -42,7 +42,7 @@ Module Subs
     Public EventsPath As String = Path.Combine(WelvotixPath, "Events")
     Public ResultsPath As String = Path.Combine(WelvotixPath, "Results")
     Public ResultsFolder As String = ResultsPath
-    Public HelpFile As String = Path.Combine(Application.StartupPath, "Welvotix.htm")
+    Public HelpFile As String = Path.Combine(Path.GetDirectoryName(GetType(Subs).Assembly.Location), "Welvotix.htm")
     Public ReadOnly Property LogFile As String
         Get
             Return Path.Combine(WelvotixPath, "Errors.log")

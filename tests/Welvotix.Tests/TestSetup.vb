@@ -6,7 +6,7 @@ Imports System.Windows.Forms
 ''' check stays in force), with its folders and settings under this test run's own HOME, and
 ''' answers the message boxes that a job shows.
 ''' </summary>
-Public Module TestSetup
+Friend Module TestSetup
 
     ''' <summary>Texts of the message boxes closed since the last StartDemo or Messages.Clear.</summary>
     Public ReadOnly Messages As New List(Of String)
@@ -29,6 +29,7 @@ Public Module TestSetup
         Welvotix.DatastoreRoutines.CreateDatastore()
         Welvotix.DatastoreRoutines.ClearDatastore()
         Welvotix.DatastoreRoutines.InitialiseOfficials(Nothing, Welvotix.Subs.MaxNoOfAdj)
+        Welvotix.DatastoreRoutines.SetTipOfDay(False)
         Messages.Clear()
         Answers.Clear()
         If Closer Is Nothing Then
@@ -38,7 +39,7 @@ Public Module TestSetup
     End Sub
 
     ''' <summary>The program's main window, made and shown as the start does.</summary>
-    Public Function MainWindow() As Object
+    Public Function MainWindow() As Welvotix.frmMain
         Dim Main = Welvotix.My.MyProject.Forms.frmMain
         If Not Main.Visible Then
             Main.Show()
