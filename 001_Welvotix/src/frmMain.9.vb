@@ -49,10 +49,10 @@ Partial Friend Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Keeps up the link to one device: connects, reads, pings, and drops a link that is closed
-    ''' or silent. Returns the lines the device sent since the last call.
+    ''' Keeps up the link to one device: connects, reads, and drops a link that is closed or
+    ''' silent. Returns the lines the device sent since the last call.
     ''' </summary>
-    Private Function PollLink(ByVal Links As Dictionary(Of Integer, DeviceLink), ByVal Index As Integer, ByVal Address As String, ByVal Ping As String) As List(Of String)
+    Private Function PollLink(ByVal Links As Dictionary(Of Integer, DeviceLink), ByVal Index As Integer, ByVal Address As String) As List(Of String)
         Dim Lines As New List(Of String)
         If Not Links.ContainsKey(Index) Then Links.Add(Index, New DeviceLink With {.Acknowledges = Links IsNot PadLinks})
         Dim Link As DeviceLink = Links(Index)
@@ -92,15 +92,18 @@ Partial Friend Class frmMain
                 CloseLink(Link)
             End If
             If (Now - Link.Heard).TotalSeconds > GetEasyDeviceTimeout(Me) Then CloseLink(Link)
-            If Link.Up And (Now - Link.Pinged).TotalSeconds >= 1 Then
-                Link.Pinged = Now
-                SendLine(Link, Ping)
-            End If
-        Catch ex As SocketException
-            ' Refused or reset: tried again on the next tick
+        Catch ex As Exception
+            ' Refused, reset or a bad address: tried again on the next tick
             CloseLink(Link)
         End Try
         Return Lines
+    End Function
+
+    ''' <summary>True once a second while the link is up: time to ping the device.</summary>
+    Private Function PingDue(ByVal Link As DeviceLink) As Boolean
+        If Not Link.Up Or (Now - Link.Pinged).TotalSeconds < 1 Then Return False
+        Link.Pinged = Now
+        Return True
     End Function
 
     Private Sub CloseLink(ByVal Link As DeviceLink)
@@ -129,13 +132,14 @@ Partial Friend Class frmMain
 
     ''' <summary>Polls a host or screen link: "ACK" clears the oldest line sent, NAK sends it again.</summary>
     Private Function PollDisplay(ByVal Links As Dictionary(Of Integer, DeviceLink), ByVal Index As Integer, ByVal Address As String) As DeviceLink
-        For Each Line As String In PollLink(Links, Index, Address, "I")
+        For Each Line As String In PollLink(Links, Index, Address)
             Dim Link As DeviceLink = Links(Index)
             If (Line = "ACK" Or Line = NAK) And Link.Lines.Count > 0 Then
                 Dim Oldest As String = Link.Lines.Dequeue()
                 If Line = NAK Then SendLine(Link, Oldest)
             End If
         Next
+        If PingDue(Links(Index)) Then SendLine(Links(Index), "I")
         Return Links(Index)
     End Function
 
@@ -153,7 +157,7 @@ Partial Friend Class frmMain
         Dim MethodName As MethodBase = New StackFrame().GetMethod()
         Try
             For Adj As Integer = 1 To MaxNoOfAdj
-                Dim Lines As List(Of String) = PollLink(PadLinks, Adj, GetJudgeIPaddress(Me, Adj), "I:" & GetEasyPadOptions(Me, Adj))
+                Dim Lines As List(Of String) = PollLink(PadLinks, Adj, GetJudgeIPaddress(Me, Adj))
                 Dim Link As DeviceLink = PadLinks(Adj)
                 If Link.Up <> GetJudgeConnected(Me, Adj) Then SetJudgeConnected(Me, Adj, Link.Up)
                 For Each Line As String In Lines
@@ -172,6 +176,7 @@ Partial Friend Class frmMain
                 If Link.Lines.Count > 0 AndAlso AdjDataReceived.TryAdd(Adj, Link.Lines.Peek) Then Link.Lines.Dequeue()
                 Dim Message As String = Nothing
                 If Link.Up AndAlso AdjDataToSend.TryRemove(Adj, Message) AndAlso Not SendLine(Link, Message) Then AdjDataToSend.TryAdd(Adj, Message)
+                If PingDue(Link) Then SendLine(Link, "I:" & GetEasyPadOptions(Me, Adj))
             Next
         Catch ex As Exception
             LogError(Me, MethodName.Name, ex, True)

@@ -61,7 +61,8 @@ Public Class frmMonitorComms
             dgvMonitor.CurrentCell = Nothing
             tmrGUI_Update.Enabled = True
             Location = GetMonitorCommsPosition()
-            Size = GetMonitorCommsSize()
+            ' No size is stored until the form has closed once: the designer's size stands till then
+            If Not GetMonitorCommsSize().IsEmpty Then Size = GetMonitorCommsSize()
             Text = "EasyPad monitor - " + GetCompName(Me, CompNumber)
 
         Catch ex As Exception
