@@ -43,8 +43,12 @@ Public Class NetworkTests
         End Sub
 
         Public Function Printed(ByVal Text As String) As Boolean
+            Return Count(Text) > 0
+        End Function
+
+        Public Function Count(ByVal Text As String) As Integer
             SyncLock Lines
-                Return Lines.Any(Function(Line) Line.Contains(Text))
+                Return Lines.Where(Function(Line) Line.Contains(Text)).Count
             End SyncLock
         End Function
     End Class
@@ -95,6 +99,7 @@ Public Class NetworkTests
             Dim MarksFile As String = Path.GetTempFileName()
             File.WriteAllText(MarksFile, Orders(Adj - 1) & vbLf)
             SetJudgeIPaddress(Nothing, Adj, StartDevice("pad", "127.0.0." & (Adj + 1), MarksFile).Address)
+            File.Delete(MarksFile)
         Next
         Assert.True(WaitFor(Function() AnyJudgeIsConnected(Nothing, "1") And AnyJudgeIsConnected(Nothing, "2") And AnyJudgeIsConnected(Nothing, "3")), "pads not connected")
 
@@ -159,7 +164,7 @@ Public Class NetworkTests
         SetScreenFontSize(Nothing, 31)
         Main.UpdateEasyScreen.PerformClick()
         Assert.True(WaitFor(Function() Screen.Printed("< O:31/")))
-        Assert.True(WaitFor(Function() Screen.Lines.Where(Function(Line) Line.StartsWith("< R:" & CompNumber & "/")).Count = 2))
+        Assert.True(WaitFor(Function() Screen.Count("< R:" & CompNumber & "/") = 2))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
