@@ -10,12 +10,12 @@ Partial Module DatastoreRoutines
     Private USBMemoryDriveName As String
     Private SecondsPerDance As Integer
     Private SecondsPerFinaldance As Integer
-    Private StartTime As String
-    Private MaxInFinal As Integer
-    Private MaxInHeat As Integer
-    Private PriorityText As String
-    Private RecallFrom13 As Integer
-    Private TimetableMargins As Margins
+    Private StartTime As String = "09:00"
+    Private MaxInFinal As Integer = 6
+    Private MaxInHeat As Integer = 12
+    Private PriorityText As String = ""
+    Private RecallFrom13 As Integer = 6
+    Private TimetableMargins As New Margins
     Private TimetableIsLandscape As Boolean
 
     'Retrieves from the dictionary the index numbers of the finalists, sorted into ascending order of final place.

@@ -734,11 +734,12 @@ Public Class frmTimetable
         'Can't set backup list equal to timetable list - makes them the same
         'which defeats the object
         Try
-            ' An empty timetable gives bounds 0 To -1, which is a zero-length array.
-            Dim temp(0 To FullTimetable.Count - 1) As TimetableClass
-            FullTimetable.CopyTo(temp)
+            ' Each row is copied, because the edits change rows in place.
             BackupTimetable.Clear()
-            BackupTimetable.AddRange(temp)
+            For Each Row In FullTimetable
+                BackupTimetable.Add(New TimetableClass(Row.Locked, Row.iItem, Row.LongTime, Row.Number, Row.Name, Row.Dances, Row.FinalDances,
+                                                       Row.iEntries, Row.iRound, Row.iRecall, Row.iHeats, Row.Qualifier, Row.Parent, Row.AllBackRound))
+            Next
             bs.ResetBindings(True)
             btnUndo.Enabled = True
         Catch ex As Exception
