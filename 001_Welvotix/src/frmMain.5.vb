@@ -468,7 +468,11 @@ Partial Friend Class frmMain
                         CompsAdded.Add(CompNumber)
                         frmCompInfo.CompNumber = CompNumber
                         frmCompInfo.NewCompetition = True
-                        frmCompInfo.ShowDialog()
+                        ' A cancelled new competition has been deleted by frmCompInfo, and the
+                        ' default instance is disposed as OpenCompetition does.
+                        Dim Accepted As Boolean = frmCompInfo.ShowDialog() = DialogResult.OK
+                        frmCompInfo.Dispose()
+                        If Not Accepted Then Exit Try
 
                         ' Only a new mixed-style competition gets children. They are sent to the
                         ' host together with it.
