@@ -1,0 +1,51 @@
+Imports System.IO
+Imports Welvotix
+Imports Welvotix.DatastoreRoutines
+Imports Xunit
+
+''' <summary>The hidden Test menu: the test event from its workbook, then tests run on it.</summary>
+Public Class TestMenuTests
+
+    ''' <summary>The main window with the Test menu shown (nothing in the program shows it).</summary>
+    Private Function MainWithTestMenu() As frmMain
+        TestSetup.StartDemo()
+        Dim Main As frmMain = TestSetup.MainWindow()
+        Main.TestToolStripMenuItem.Visible = True
+        Return Main
+    End Function
+
+    ''' <summary>Entry numbers dancing in the competition's current round, ascending.</summary>
+    Private Function InRound(ByVal CompNumber As Integer) As Integer()
+        Dim Round As Integer = GetCompRound(Nothing, CompNumber)
+        Return GetCompEntries(Nothing, CompNumber).Where(Function(kvp) kvp.Value.Round = Round).Select(Function(kvp) kvp.Key).OrderBy(Function(n) n).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ImportTestEventThenTest1RecallsSixCouples()
+        Dim Main As frmMain = MainWithTestMenu()
+        Main.ImportBallroomEventToolStripMenuItem.PerformClick()
+
+        ' Every workbook row is one competition, so each test's number holds its dances.
+        Assert.Equal(44, GetNumberOfComps(Nothing, False))
+        Assert.Equal("CSJWTQ", GetCompDances(Nothing, 14))
+        Assert.Equal("WQ", GetCompDances(Nothing, 20))
+        Assert.Equal("WTFCSR", GetCompDances(Nothing, 44))
+        Assert.Equal("Eve Evans", GetJudgeName(Nothing, 5))
+        Assert.True(File.Exists(Path.Combine(Subs.EventsPath, "Test Event.ecx")))
+
+        Main.DoTest1ToolStripMenuItem.PerformClick()
+
+        Assert.Equal(2, GetCompRound(Nothing, 1))
+        Assert.Equal({101, 103, 104, 106, 107, 110}, InRound(1))
+    End Sub
+
+    <Fact>
+    Public Sub TestBeforeTheTestEventAsksForIt()
+        Dim Main As frmMain = MainWithTestMenu()
+
+        Main.DoTest4ToolStripMenuItem.PerformClick()
+
+        Assert.Contains(TestSetup.Messages, Function(m) m.Contains("import the test event first"))
+    End Sub
+
+End Class
