@@ -32,6 +32,7 @@ Public Class TestMenuTests
         Assert.Equal("WTFCSR", GetCompDances(Nothing, 44))
         Assert.Equal("Eve Evans", GetJudgeName(Nothing, 5))
         Assert.True(File.Exists(Path.Combine(Subs.EventsPath, "Test Event.ecx")))
+        Assert.True(GetTenDanceDetect())
 
         Main.DoTest1ToolStripMenuItem.PerformClick()
 
