@@ -257,6 +257,8 @@ Module Subs
     Public Sub AcroRead(Verb As String, FileName As String, ShowCmd As Integer)
         Try
             Dim Info As New ProcessStartInfo(FileName) With {.UseShellExecute = True, .Verb = Verb}
+            ' The callers build Windows paths; lp and xdg-open take the file's real path.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then FileName = FileName.Replace("\", "/")
             If Verb = "print" AndAlso Environment.OSVersion.Platform = PlatformID.Unix Then
                 Info = New ProcessStartInfo("lp", """" & FileName & """") With {.UseShellExecute = False}
             ElseIf Environment.OSVersion.Platform = PlatformID.Unix Then

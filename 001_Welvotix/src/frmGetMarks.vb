@@ -31,7 +31,9 @@ Public Class frmGetMarks
             grdMarks.Columns(0).ReadOnly = True
             Dim Dances As String = GetCompDances(Me, CompNumber)
             For Dance As Integer = 1 To GetCompDancesCount(Me, CompNumber)
-                grdMarks.Columns.Add("Dance" & Dance, DecodeDance(Me, Dance, Mid(Dances, Dance, 1), CompNumber, False))
+                ' A disco event's one "dance" has no name.
+                Dim DanceName As String = DecodeDance(Me, Dance, Mid(Dances, Dance, 1), CompNumber, False)
+                grdMarks.Columns.Add("Dance" & Dance, If(DanceName.Trim = "", "Marks", DanceName))
             Next
             For Each Letter As Char In AdjLetters
                 grdMarks.Rows.Add(Letter.ToString)

@@ -314,7 +314,8 @@ Friend Class frmInputRound
     End Sub
 
     Private Sub txtNoOfEntries_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtNoOfEntries.Validating
-        If Me.txtNoOfEntries.TextLength = 0 Then
+        ' Mono validates the box on the way to OK even while it is hidden.
+        If Me.txtNoOfEntries.Visible And Me.txtNoOfEntries.TextLength = 0 Then
             MsgBox("Please enter number of first round entries", MsgBoxStyle.Critical, "WelvotixDotNet")
             e.Cancel = True
         End If

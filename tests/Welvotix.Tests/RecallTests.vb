@@ -17,7 +17,6 @@ Public Class RecallTests
         Dim Comp As Integer = NewCompetition(12)
         Dim Main As Welvotix.frmMain = SelectComp(Comp)
         Using New Driver("3", "6", Round1Marks, "current")
-            Main.btnRecall.Enabled = True      ' as selecting a row does
             Main.btnRecall.PerformClick()
             WaitFor(Function() GetCompRound(Nothing, Comp) = 2)
         End Using
@@ -110,7 +109,6 @@ Public Class RecallTests
         SetCompEntryRound(Nothing, Comp, 4, 2)         ' a bye does not dance
         Dim Main As Welvotix.frmMain = SelectComp(Comp)
         Using New Driver("1", "2", {{"1 4", "1 2"}}, "")
-            Main.btnRecall.Enabled = True
             Main.btnRecall.PerformClick()
         End Using
         Assert.Contains(TestSetup.Messages, Function(m) m.Contains("4 (adjudicator A, Waltz) is not a number dancing in this round"))
