@@ -241,6 +241,7 @@ Partial Friend Class frmMain
                     .FinalDances = FinalDances
                     .Finished = Finished
                     .FirstRoundEntryCount = FirstRoundCount
+                    .Heats = HeatCount
                     .Judges = Judges
                     .JudgesCount = JudgesCount
                     ' GradePoints takes the value read from COMPETITION_LOSE_LIVES.
@@ -323,6 +324,7 @@ Partial Friend Class frmMain
                     .FinalDances = FinalDances
                     .Finished = Finished
                     .FirstRoundEntryCount = FirstRoundCount
+                    .Heats = HeatCount
                     .Judges = Judges
                     .JudgesCount = JudgesCount
                     .MixedStyle = MixedStyle
@@ -411,7 +413,6 @@ Partial Friend Class frmMain
                 FinalSheetFinalistIndex = 1
                 For Each ListNode In XMLList
                     FinalSheetFinalistNumber = If (IsNothing (ListNode.SelectSingleNode ("FINAL_SHEET_FINALIST_NUMBER")), 0, ListNode.SelectSingleNode ("FINAL_SHEET_FINALIST_NUMBER").InnerText)
-                    SetFinalSheetDancesEntryNumber (Me, CompNumber, DanceNumber, FinalSheetFinalistIndex, FinalSheetFinalistNumber)
                     AnnouncedPosition = If (IsNothing (ListNode.SelectSingleNode ("FINAL_SHEET_SUMMARY_ANNOUNCED_POSITION")), 0, ListNode.SelectSingleNode ("FINAL_SHEET_SUMMARY_ANNOUNCED_POSITION").InnerText)
                     SetFinalSheetSummaryAnnouncedPosition (Me, CompNumber, FinalSheetFinalistIndex, AnnouncedPosition)
                     LoseLives = Not IsNothing (ListNode.SelectSingleNode ("FINAL_SHEET_SUMMARY_LOST_LIFE")) AndAlso ListNode.SelectSingleNode ("FINAL_SHEET_SUMMARY_LOST_LIFE").InnerText
@@ -422,11 +423,15 @@ Partial Friend Class frmMain
                         DanceNumber = If(IsNothing (SubListNode4.SelectSingleNode("FINAL_SHEET_DANCE")), 0, SubListNode4.SelectSingleNode ("FINAL_SHEET_DANCE").InnerText)
                         AdjNumber = If(IsNothing (SubListNode4.SelectSingleNode("FINAL_SHEET_ADJ")), 0, SubListNode4.SelectSingleNode ("FINAL_SHEET_ADJ").InnerText)
                         FinalSheetPlacing = If(IsNothing (SubListNode4.SelectSingleNode ("FINAL_SHEET_PLACING")), 0, SubListNode4.SelectSingleNode ("FINAL_SHEET_PLACING").InnerText)
+                        SetFinalSheetDancesEntryNumber (Me, CompNumber, DanceNumber, FinalSheetFinalistIndex, FinalSheetFinalistNumber)
                         SetFinalSheetDancesMark (Me, CompNumber, FinalSheetFinalistIndex, DanceNumber, AdjNumber, FinalSheetPlacing)
                     Next
 
+                    ' The placings carry no dance number: they follow the dances in order, from 1.
                     FinalSheetDancesPlacing = ListNode.SelectNodes ("FINAL_SHEET_DANCE_PLACING")
+                    DanceNumber = 0
                     For Each FinalSheetDancePlacing In FinalSheetDancesPlacing
+                        DanceNumber = DanceNumber + 1
                         FinalSheetDanceResult = If (IsNothing (FinalSheetDancePlacing.SelectSingleNode ("FINAL_SHEET_DANCE_RESULT")), 0, FinalSheetDancePlacing.SelectSingleNode ("FINAL_SHEET_DANCE_RESULT").InnerText)
                         SetFinalSheetDancesDanceResult (Me, CompNumber, DanceNumber, FinalSheetFinalistIndex, FinalSheetDanceResult)
                     Next
