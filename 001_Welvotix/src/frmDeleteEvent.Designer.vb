@@ -40,6 +40,7 @@ Partial Class frmDeleteEvent
         Me.lstEvents.ItemHeight = 16
         Me.lstEvents.Location = New System.Drawing.Point(12, 32)
         Me.lstEvents.Name = "lstEvents"
+        Me.lstEvents.Sorted = True
         Me.lstEvents.Size = New System.Drawing.Size(360, 244)
         Me.lstEvents.TabIndex = 1
         '
@@ -77,7 +78,7 @@ Partial Class frmDeleteEvent
         Me.MinimizeBox = False
         Me.Name = "frmDeleteEvent"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Delete Event"
         Me.ResumeLayout(False)
         Me.PerformLayout()

@@ -26,7 +26,7 @@ Partial Friend Class frmMain
                 TabControl1.TabPages(0).Dispose()
             Loop
             LastTabNumber = 1
-            txtEventName.Text = ""
+            txtEventName.Text = "Untitled Event"
         Catch ex As Exception
             LogError(Me, MethodName.Name, ex, True)
         End Try
@@ -55,6 +55,10 @@ Partial Friend Class frmMain
     Private Sub ImportEventToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImportEventToolStripMenuItem.Click
         Dim MethodName As MethodBase = New StackFrame().GetMethod()
         Try
+            ' frmImportEvent saves the event as it closes, after disposing itself: a Save As dialog
+            ' opened from there hangs the program under Mono, so an unsaved event gets its file first.
+            If EventFileName = "" Then SaveEvent()
+            If EventFileName = "" Then Exit Sub
             Dim Dialog As New OpenFileDialog With {.Title = "Import Event", .Filter = "Microsoft Excel files|*.xlsx;*.xls", .CheckFileExists = True}
             If Dialog.ShowDialog() = DialogResult.OK Then
                 frmImportEvent.ExcelFile = Dialog.FileName

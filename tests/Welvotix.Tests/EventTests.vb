@@ -64,7 +64,7 @@ Public Class EventTests
         Assert.Contains("WelvotixDotNet: Do you want to save your data?", TestSetup.Messages)
         Assert.Equal(0, GetNumberOfComps(Main, True))
         Assert.Equal({"Tab 1", "+"}, Main.TabControl1.TabPages.Cast(Of TabPage).Select(Function(t) t.Text.Trim))
-        Assert.Equal("", Main.txtEventName.Text)
+        Assert.Equal("Untitled Event", Main.txtEventName.Text)
         Assert.Equal("", GetJudgeName(Main, 1))
 
         AnswerFileDialog(FirstFile)
