@@ -30,6 +30,14 @@ Friend Module TestSetup
         Welvotix.DatastoreRoutines.ClearDatastore()
         Welvotix.DatastoreRoutines.InitialiseOfficials(Nothing, Welvotix.Subs.MaxNoOfAdj)
         Welvotix.DatastoreRoutines.SetTipOfDay(False)
+        ' A main window left by an earlier test gets an empty event, as New Event leaves it.
+        Dim Main = Welvotix.My.MyProject.Forms.frmMain
+        If Main.IsHandleCreated Then
+            Main.ClearEvent(False)
+            Main.chkShowFinished.Checked = False
+            Main.AddNewTabPage("Tab 1")
+            Main.UpdateDataGridViewFromComps()
+        End If
         Messages.Clear()
         Answers.Clear()
         If Closer Is Nothing Then
