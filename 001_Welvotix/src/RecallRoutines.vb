@@ -293,7 +293,7 @@ Module RecallRoutines
                         SendRecallToWebsite(Formname, CompNumber, NumberOfHeats)
                     Else
                         'Get rid of the recall from the website
-                        Dim Result As Boolean = DeleteFileFromServer(Formname, GetFTPRecallsFolder() & "/" & frmMain.txtEventName.Text, PDFFileName, GetFTPRecallsHost,
+                        Dim Result As Boolean = DeleteFileFromServer(Formname, GetFTPRecallsFolder() & "/" & frmMain.txtEventName.Text, GetCompName(Formname, CompNumber) & ".txt", GetFTPRecallsHost,
                         GetFTPRecallsUser, GetFTPRecallsPassword)
                         frmMain.pbGlobe.BackgroundImage = If(Result, My.Resources.Resource1.Globe_green, My.Resources.Resource1.Globe_red)
                     End If
@@ -882,7 +882,7 @@ NextJudge:
                         SendRecallToWebsite(Formname, CompNumber, BringingBack)
                     Else
                         'Get rid of the recall from the website
-                        Dim Result As Boolean = DeleteFileFromServer(Formname, GetFTPRecallsFolder() & "/" & frmMain.txtEventName.Text, PDFFileName, GetFTPRecallsHost,
+                        Dim Result As Boolean = DeleteFileFromServer(Formname, GetFTPRecallsFolder() & "/" & frmMain.txtEventName.Text, GetCompName(Formname, CompNumber) & ".txt", GetFTPRecallsHost,
                         GetFTPRecallsUser, GetFTPRecallsPassword)
                         frmMain.pbGlobe.BackgroundImage = If(Result, My.Resources.Resource1.Globe_green, My.Resources.Resource1.Globe_red)
                     End If

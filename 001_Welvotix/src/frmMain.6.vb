@@ -288,7 +288,7 @@ Partial Friend Class frmMain
                             ' The folder is renamed only when an old one exists. Otherwise the new
                             ' name is simply accepted.
                             If Result2 = 1 then
-                                Dim Result3 As Boolean = FTPRoutines.RenameServerFolder(Me, DatastoreRoutines.GetFTPRecallsFolder & "/" & Eventname, DatastoreRoutines.GetFTPRecallsFolder & "/" & txtEventName.Text,DatastoreRoutines.GetFTPResultsHost , DatastoreRoutines.GetFTPResultsUser, DatastoreRoutines.GetFTPResultsPassword)
+                                Dim Result3 As Boolean = FTPRoutines.RenameServerFolder(Me, DatastoreRoutines.GetFTPRecallsFolder & "/" & Eventname, DatastoreRoutines.GetFTPRecallsFolder & "/" & txtEventName.Text,DatastoreRoutines.GetFTPRecallsHost , DatastoreRoutines.GetFTPRecallsUser, DatastoreRoutines.GetFTPRecallsPassword)
                                 ' The globe turns green or red to show whether the rename
                                 ' succeeded.
                                 pbGlobe.BackgroundImage = if(Result3, My.Resources.Resource1.Globe_green, My.Resources.Resource1.Globe_red)
