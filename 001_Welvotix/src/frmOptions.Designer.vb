@@ -43,12 +43,12 @@ Partial Class frmOptions
         Me.pnlButtons.Controls.Add(Me.btnCancel)
         Me.pnlButtons.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.pnlButtons.Name = "pnlButtons"
-        Me.pnlButtons.Size = New System.Drawing.Size(620, 56)
+        Me.pnlButtons.Size = New System.Drawing.Size(660, 56)
         Me.pnlButtons.TabIndex = 1
         '
         'btnSave
         '
-        Me.btnSave.Location = New System.Drawing.Point(180, 10)
+        Me.btnSave.Location = New System.Drawing.Point(200, 10)
         Me.btnSave.Name = "btnSave"
         Me.btnSave.Size = New System.Drawing.Size(123, 36)
         Me.btnSave.TabIndex = 0
@@ -57,7 +57,7 @@ Partial Class frmOptions
         '
         'btnCancel
         '
-        Me.btnCancel.Location = New System.Drawing.Point(317, 10)
+        Me.btnCancel.Location = New System.Drawing.Point(337, 10)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(123, 36)
         Me.btnCancel.TabIndex = 1
@@ -69,7 +69,7 @@ Partial Class frmOptions
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(620, 700)
+        Me.ClientSize = New System.Drawing.Size(660, 700)
         Me.Controls.Add(Me.tlpOptions)
         Me.Controls.Add(Me.pnlButtons)
         Me.Name = "frmOptions"
