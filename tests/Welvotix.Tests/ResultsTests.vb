@@ -114,11 +114,12 @@ Public Class ResultsTests
                 Main.mnuViewResults.PerformClick()
             End Using
             WaitFor(Function() File.Exists(Opened))
+            Assert.Equal(Picked, File.ReadAllText(Opened).Trim())
         Finally
             Environment.SetEnvironmentVariable("PATH", OldPath)
+            Directory.Delete(Bin, True)
         End Try
         Assert.Equal({"Adult Tango - Final (2).pdf", "Adult Waltz - Final (1).pdf"}, Listed)
-        Assert.Equal(Picked, File.ReadAllText(Opened).Trim())
     End Sub
 
     <Fact>
