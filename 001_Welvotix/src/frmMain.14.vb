@@ -19,14 +19,6 @@ Partial Friend Class frmMain
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Eventname holds the last accepted event name for txtEventName_Validating: on entering the
-    ''' box it is the name in force, whether typed before or loaded with the event.
-    ''' </summary>
-    Private Sub txtEventName_Enter(sender As Object, e As EventArgs) Handles txtEventName.Enter
-        Eventname = txtEventName.Text
-    End Sub
-
     ''' <summary>Asks for the CSV file, then frmExportResults writes the finished competitions to it.</summary>
     Private Sub ExportResultsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExportResultsToolStripMenuItem.Click
         Dim MethodName As MethodBase = New StackFrame().GetMethod()
