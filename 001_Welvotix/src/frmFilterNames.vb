@@ -5,7 +5,7 @@ Public Class frmFilterNames
         ' Opens exactly over frmNames.
         Me.Size = frmNames.Size
         Me.Location = frmNames.Location
-        Me.DisableMove(Me)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Me.DisableMove(Me)   ' user32 is there only on Windows
         rtbNames.Text = AllNames
     End Sub
 

@@ -21,7 +21,7 @@ Public Class frmPanelBuilder
             Dim dup As Integer = 0
             Dim NVC As Boolean = False
             For i = 1 To MaxNoOfAdj
-                If txtJudges.Text.Length > 0 And InStr(GetJudgePanel(Me, i), txtJudges.Text) > 0 Then
+                If txtPanel.Text.Length > 0 And InStr(GetJudgePanel(Me, i), txtPanel.Text) > 0 Then
                     GetJudgeNVC(Me, i, NVC)
                     If NVC = False Then
                         dup += 1
