@@ -26,9 +26,9 @@ Partial Friend Class frmMain
                     If dgvDisplayed.SelectedCells.Count = 0 Then
                         MsgBox("Please select a competition", vbInformation + vbOKOnly, "WelvotixDotNet")
                     Else
-                        Dim intCurrentRowIndex As Integer = dgvDisplayed.CurrentRow.Index
+                        Dim intCurrentRowIndex As Integer = dgvDisplayed.SelectedCells(0).RowIndex
                         If intCurrentRowIndex > -1 Then
-                            ' Cell 0 of the current row holds the competition number. Option
+                            ' Cell 0 of the selected row holds the competition number. Option
                             ' Strict Off converts it implicitly.
                             Dim intCompNumber As Integer = dgvDisplayed.Rows(intCurrentRowIndex).Cells(0).Value
                             'Must lookup by event,year,comp

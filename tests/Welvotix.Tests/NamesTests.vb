@@ -208,6 +208,24 @@ Public Class NamesTests
     End Sub
 
     <Fact>
+    Public Sub EntriesJustAddedAreNamedInTheirCompetition()
+        Dim CompNumber As Integer = StartWithComp("Novice Cha")
+        Run(Main.AddNumbersToolStripMenuItem, Answer("11-12"))
+        Dim Listed As Integer = -1
+        Run(Main.mnuCmpNames,
+            Function()
+                Dim Names = Shown(Of frmNames)()
+                If Names Is Nothing Then Return False
+                Listed = Names.dgvNames.Rows.Count
+                Names.dgvNames.Rows(0).Cells(1).Value = "Hal Kent"
+                Names.btnOK.PerformClick()
+                Return True
+            End Function)
+        Assert.Equal(2, Listed)
+        Assert.Equal("Hal Kent", GetCompEntryNames(Nothing, CompNumber, 11))
+    End Sub
+
+    <Fact>
     Public Sub CompetitionNamesGoToItsEntriesAndBadNumbersAreRefused()
         Dim CompNumber As Integer = StartWithComp("Novice Tango", 7, 8)
         Dim Names As New frmNames With {.CompNumber = CompNumber}
