@@ -42,7 +42,7 @@ Module Subs
     Public EventsPath As String = Path.Combine(WelvotixPath, "Events")
     Public ResultsPath As String = Path.Combine(WelvotixPath, "Results")
     Public ResultsFolder As String = ResultsPath
-    Public HelpFile As String = Path.Combine(Application.StartupPath, "Welvotix.htm")
+    Public HelpFile As String = Path.Combine(Path.GetDirectoryName(GetType(Subs).Assembly.Location), "Welvotix.htm")
     Public ReadOnly Property LogFile As String
         Get
             Return Path.Combine(WelvotixPath, "Errors.log")
@@ -257,6 +257,8 @@ Module Subs
     Public Sub AcroRead(Verb As String, FileName As String, ShowCmd As Integer)
         Try
             Dim Info As New ProcessStartInfo(FileName) With {.UseShellExecute = True, .Verb = Verb}
+            ' The callers build Windows paths; lp and xdg-open take the file's real path.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then FileName = FileName.Replace("\", "/")
             If Verb = "print" AndAlso Environment.OSVersion.Platform = PlatformID.Unix Then
                 Info = New ProcessStartInfo("lp", """" & FileName & """") With {.UseShellExecute = False}
             ElseIf Environment.OSVersion.Platform = PlatformID.Unix Then
