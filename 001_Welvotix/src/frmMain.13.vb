@@ -29,7 +29,7 @@ Partial Friend Class frmMain
                 Exit Try
             End If
 
-            Dim AddNo As String = InputBox("Please enter the number, or a range such as 12-20, to add to " & GetCompName(Me, CompNumber), "WelvotixDotNet").Trim
+            Dim AddNo As String = InputBox("Please enter the number(s) to be added", "WelvotixDotNet").Trim
             ' InputBox returns an empty string on Cancel, so cancelling does nothing.
             If AddNo.Length = 0 Then Exit Try
 
