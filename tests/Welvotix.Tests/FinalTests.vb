@@ -171,6 +171,39 @@ Public Class FinalTests
     End Sub
 
     <Fact>
+    Public Sub FinalSetupTakesJudgesByNumberOrPanelAndRefusesAnNvc()
+        Dim Main As frmMain = StartFinals()
+        Dim Comp As Integer = AddFinal(Main, "Open Ballroom", "WT", 11, 6)
+        SetJudgeNVC(Main, 2, True)
+        SetJudgeDetails(Main, 4, "Judge D", "X")
+        SetJudgeDetails(Main, 6, "Judge F", "X")
+        Dim Letters As New List(Of String)
+        Dim Filler As Timer = WhenOpen(Of frmInputFinal)(Sub(Setup)
+                                                              Letters.Add(Setup.txtLetters.Text)
+                                                              For Each Typed As String In {"3", "X"}
+                                                                  Setup.txtNoOfAdj.Text = Typed
+                                                                  Setup.ValidateChildren()
+                                                                  Letters.Add(Setup.txtLetters.Text)
+                                                              Next
+                                                              Setup.txtLetters.Text = "DB"
+                                                              Setup.cmdOK.PerformClick()
+                                                              Setup.txtLetters.Text = "DF"
+                                                              Setup.cmdOK.PerformClick()
+                                                          End Sub)
+        Dim Answer As DialogResult
+        Using Setup As New frmInputFinal With {.CompNumber = Comp}
+            Answer = Setup.ShowDialog()
+            Assert.Equal(2, Setup.NoOfAdjudicators)
+        End Using
+        Filler.Stop()
+        ' The last round's judges are offered; 3 skips the NVC B; panel X is D and F.
+        Assert.Equal({"ABCDE", "ACD", "DF"}, Letters)
+        Assert.Contains("WelvotixDotNet: Adjudicator B is unknown, NVC or entered twice", TestSetup.Messages)
+        Assert.Equal(DialogResult.OK, Answer)
+        Assert.Equal("4 6", GetCompJudgesNumbers(Main, Comp))
+    End Sub
+
+    <Fact>
     Public Sub AddDanceAddsAChosenDanceToTheCompetitionAndItsFinalSheet()
         Dim Main As frmMain = StartFinals()
         Dim Comp As Integer = AddFinal(Main, "Open Ballroom", "WT", 11, 3)
