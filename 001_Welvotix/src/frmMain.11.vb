@@ -17,7 +17,7 @@ Partial Friend Class frmMain
         Dim MethodName As MethodBase = New StackFrame().GetMethod()
         Try
             Dim CompNumber As Integer = GetSelectedCompNumber()
-            If CompNumber < 0 Then
+            If CompNumber < 1 Then
                 MsgBox("Please select a competition", MsgBoxStyle.Information, "WelvotixDotNet")
                 Exit Sub
             End If
@@ -53,13 +53,6 @@ Partial Friend Class frmMain
             LogError(Me, MethodName.Name, ex, True)
         End Try
     End Sub
-
-    ''' <summary>The competition of the selected row of the displayed grid, or -1.</summary>
-    Private Function GetSelectedCompNumber() As Integer
-        Dim dgv As DataGridView = GetDisplayedDataGridView()
-        If dgv IsNot Nothing AndAlso dgv.SelectedRows.Count > 0 Then Return CInt(Val(dgv.SelectedRows(0).Cells(0).Value))
-        Return -1
-    End Function
 
     ''' <summary>
     ''' Places a final whose marks are on its final sheet: Rule 5 (with 6 to 8) in each dance, then
@@ -100,7 +93,8 @@ Partial Friend Class frmMain
             End If
 
             If Not Test Then
-                SaveEvent()
+                ' As on closing: an event never saved has no file to save to.
+                If EventFileName.Length > 0 Then SaveEvent()
                 If GetHostConnectedCount(Me) > 0 Then SendCompsToEasyHost(Changed)
                 ' The screen shows recalls, so the finished competition leaves it.
                 If GetScreenConnectedCount(Me) > 0 Then
@@ -122,7 +116,7 @@ Partial Friend Class frmMain
         Dim MethodName As MethodBase = New StackFrame().GetMethod()
         Try
             Dim CompNumber As Integer = GetSelectedCompNumber()
-            If CompNumber < 0 OrElse Not GetCompFinished(Me, CompNumber) OrElse Not FinalSheetExistsInDictionary(Me, CompNumber) Then
+            If CompNumber < 1 OrElse Not GetCompFinished(Me, CompNumber) OrElse Not FinalSheetExistsInDictionary(Me, CompNumber) Then
                 MsgBox("Please select a finished final", MsgBoxStyle.Information, "WelvotixDotNet")
             ElseIf MsgBox("Undo the final of " & GetCompName(Me, CompNumber) & "?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "WelvotixDotNet") = MsgBoxResult.Yes Then
                 SetCompFinished(Me, CompNumber, False)
@@ -151,7 +145,7 @@ Partial Friend Class frmMain
         Dim MethodName As MethodBase = New StackFrame().GetMethod()
         Try
             Dim CompNumber As Integer = GetSelectedCompNumber()
-            If CompNumber < 0 OrElse Not FinalSheetExistsInDictionary(Me, CompNumber) OrElse GetCompInWork(Me, CompNumber) Then
+            If CompNumber < 1 OrElse Not FinalSheetExistsInDictionary(Me, CompNumber) OrElse GetCompInWork(Me, CompNumber) Then
                 MsgBox("Please select a competition whose final has been marked", MsgBoxStyle.Information, "WelvotixDotNet")
                 Exit Sub
             End If
