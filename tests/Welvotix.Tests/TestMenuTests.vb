@@ -41,6 +41,21 @@ Public Class TestMenuTests
     End Sub
 
     <Fact>
+    Public Sub Test6PlacesItsFinalFromThePlacings()
+        Dim Main As frmMain = MainWithTestMenu()
+        Main.ImportBallroomEventToolStripMenuItem.PerformClick()
+
+        Main.DoTest6ToolStripMenuItem.PerformClick()
+
+        ' Six couples make a final; its summary ties need Rules 10 and 11.
+        Assert.True(GetCompFinished(Nothing, 30))
+        Dim Places = Enumerable.Range(1, 6).ToDictionary(Function(k) GetFinalSheetSummaryEntryNumber(Nothing, 30, k), Function(k) GetFinalSheetSummaryFinalPosition(Nothing, 30, k))
+        Assert.Equal({304, 305, 302, 301, 306, 303}, Places.OrderBy(Function(p) p.Value).Select(Function(p) p.Key).ToArray())
+        Assert.True(GetCompRule11Applied(Nothing, 30))
+        Assert.True(File.Exists(Path.Combine(Subs.ResultsFolder, "Beginners Ballroom - Final (30).pdf")))
+    End Sub
+
+    <Fact>
     Public Sub TestBeforeTheTestEventAsksForIt()
         Dim Main As frmMain = MainWithTestMenu()
 
