@@ -247,7 +247,11 @@ Module Subs
 
     Public Sub ShowHelp(FormName As Form, FileName As String)
         Try
-            Process.Start(FileName)
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Process.Start("xdg-open", """" & FileName & """")
+            Else
+                Process.Start(FileName)
+            End If
         Catch ex As Exception
             LogError(FormName, "ShowHelp", ex, True)
         End Try
