@@ -313,13 +313,7 @@ Public Class FinalTests
     ''' <summary>The text of a results PDF, read back with pdftotext.</summary>
     Private Shared Function PdfText(Name As String) As String
         Dim FileName As String = (Subs.ResultsFolder & "\" & Name).Replace("\", "/")
-        Assert.True(File.Exists(FileName), FileName)
-        Dim Info As New ProcessStartInfo("pdftotext", "-layout """ & FileName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using Reader As Process = Process.Start(Info)
-            Dim Text As String = Reader.StandardOutput.ReadToEnd()
-            Reader.WaitForExit()
-            Return Text
-        End Using
+        Return TestSetup.PdfText(FileName)
     End Function
 
 #End Region

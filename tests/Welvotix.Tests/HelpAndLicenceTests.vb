@@ -126,25 +126,9 @@ Public Class HelpAndLicenceTests
     Public Sub HelpOpensTheShippedHelpFileInTheViewer()
         TestSetup.StartDemo()
         Assert.NotEmpty(File.ReadAllLines(Path.Combine(Path.GetDirectoryName(Welvotix.Subs.HelpFile), "TIPOFDAY.TXT")))
-        ' A stand-in viewer on PATH records what it is asked to open.
-        Dim Bin As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "viewer" & Guid.NewGuid.ToString("N"))).FullName
-        Dim Opened As String = Path.Combine(Bin, "opened.txt")
-        File.WriteAllText(Path.Combine(Bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & Opened & """" & vbLf)
-        Process.Start("chmod", "+x """ & Path.Combine(Bin, "xdg-open") & """").WaitForExit()
-        Dim OldPath As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", Bin & ":" & OldPath)
-        Try
-            TestSetup.MainWindow().mnuEasyHelp.PerformClick()
-            Dim Waited As Integer = 0
-            Do Until File.Exists(Opened) AndAlso File.ReadAllText(Opened).Length > 0 OrElse Waited > 100
-                Threading.Thread.Sleep(50) : Waited += 1
-            Loop
-            Assert.Equal(Welvotix.Subs.HelpFile, File.ReadAllText(Opened).Trim())
-            Assert.Contains("<h1>Welvotix Help</h1>", File.ReadAllText(Welvotix.Subs.HelpFile))
-        Finally
-            Environment.SetEnvironmentVariable("PATH", OldPath)
-            Directory.Delete(Bin, True)
-        End Try
+        Dim Opened As String = OpenedInViewer(Sub() TestSetup.MainWindow().mnuEasyHelp.PerformClick())
+        Assert.Equal(Welvotix.Subs.HelpFile, Opened)
+        Assert.Contains("<h1>Welvotix Help</h1>", File.ReadAllText(Welvotix.Subs.HelpFile))
     End Sub
 
 End Class

@@ -53,17 +53,6 @@ Public Class NetworkTests
         End Function
     End Class
 
-    ''' <summary>Lets the program's timers run until Done, or for at most 20 seconds.</summary>
-    Private Shared Function WaitFor(ByVal Done As Func(Of Boolean)) As Boolean
-        Dim Until As Date = Now.AddSeconds(20)
-        Do Until Done()
-            If Now > Until Then Return False
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Return True
-    End Function
-
     ''' <summary>Demo mode, and the main window shown, which starts its device timers.</summary>
     Private Shared Function ShowMainWindow() As Welvotix.frmMain
         TestSetup.StartDemo()

@@ -166,22 +166,6 @@ Public Class RecallTests
             .Select(Function(i) GetRecallSheetCoupleNumber(Nothing, Comp, i)).OrderBy(Function(n) n).ToArray
     End Function
 
-    Private Shared Sub WaitFor(ByVal Condition As Func(Of Boolean))
-        Dim Until As Date = Date.Now.AddSeconds(20)
-        Do Until Condition() Or Date.Now > Until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
-
-    Private Shared Function PdfText(ByVal FileName As String) As String
-        Assert.True(File.Exists(FileName), FileName)
-        Dim Info As New ProcessStartInfo("pdftotext", "-layout """ & FileName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using Reader As Process = Process.Start(Info)
-            Return Reader.StandardOutput.ReadToEnd()
-        End Using
-    End Function
-
     ''' <summary>
     ''' Fills the recall dialogs as a user does while a job runs: frmInputRound (adjudicators,
     ''' number to recall), frmGetMarks (Marks(adjudicator, dance)) and frmRecallDecision.

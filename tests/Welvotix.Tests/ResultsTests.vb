@@ -94,31 +94,20 @@ Public Class ResultsTests
         Dim Picked As String = ResultFile("Adult Waltz - Final (1).pdf")
         ResultFile("Adult Tango - Final (2).pdf")
         File.WriteAllText(Path.Combine(Welvotix.Subs.ResultsFolder, "notes.txt"), "")
-        ' A stand-in viewer on PATH records what it is asked to open.
-        Dim Bin As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "viewer" & Guid.NewGuid.ToString("N"))).FullName
-        Dim Opened As String = Path.Combine(Bin, "opened.txt")
-        File.WriteAllText(Path.Combine(Bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & Opened & """" & vbLf)
-        Process.Start("chmod", "+x """ & Path.Combine(Bin, "xdg-open") & """").WaitForExit()
-        Dim OldPath As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", Bin & ":" & OldPath)
         Dim Listed As String() = Nothing
-        Try
-            Using New FormDriver(Sub(Open)
-                                     Dim View = TryCast(Open, Welvotix.frmViewResults)
-                                     If View Is Nothing Then Return
-                                     Listed = View.lstResults.Items.Cast(Of String).ToArray()
-                                     View.lstResults.SelectedItem = Path.GetFileName(Picked)
-                                     View.btnOpen.PerformClick()
-                                     View.btnClose.PerformClick()
-                                 End Sub)
-                Main.mnuViewResults.PerformClick()
-            End Using
-            WaitFor(Function() File.Exists(Opened))
-            Assert.Equal(Picked, File.ReadAllText(Opened).Trim())
-        Finally
-            Environment.SetEnvironmentVariable("PATH", OldPath)
-            Directory.Delete(Bin, True)
-        End Try
+        Dim Opened As String = OpenedInViewer(Sub()
+                                                  Using New FormDriver(Sub(Open)
+                                                                           Dim View = TryCast(Open, Welvotix.frmViewResults)
+                                                                           If View Is Nothing Then Return
+                                                                           Listed = View.lstResults.Items.Cast(Of String).ToArray()
+                                                                           View.lstResults.SelectedItem = Path.GetFileName(Picked)
+                                                                           View.btnOpen.PerformClick()
+                                                                           View.btnClose.PerformClick()
+                                                                       End Sub)
+                                                      Main.mnuViewResults.PerformClick()
+                                                  End Using
+                                              End Sub, 10)
+        Assert.Equal(Picked, Opened)
         Assert.Equal({"Adult Tango - Final (2).pdf", "Adult Waltz - Final (1).pdf"}, Listed)
     End Sub
 
@@ -233,14 +222,6 @@ Public Class ResultsTests
     Private Shared Function AllControls(ByVal Parent As Control) As IEnumerable(Of Control)
         Return Parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
-
-    Private Shared Sub WaitFor(ByVal Condition As Func(Of Boolean))
-        Dim Until As Date = Date.Now.AddSeconds(10)
-        Do Until Condition() Or Date.Now > Until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
 
     ''' <summary>Acts once on each form that a job opens (as a user would), while the job runs.</summary>
     Friend Class FormDriver

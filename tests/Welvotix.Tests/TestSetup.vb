@@ -56,6 +56,49 @@ Friend Module TestSetup
         Return Main
     End Function
 
+    ''' <summary>Lets the program's timers run until Done, or for at most Seconds; says whether Done.</summary>
+    Public Function WaitFor(ByVal Done As Func(Of Boolean), Optional ByVal Seconds As Integer = 20) As Boolean
+        Dim Until As Date = Now.AddSeconds(Seconds)
+        Do Until Done()
+            If Now > Until Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>The text of a PDF file, read back with pdftotext.</summary>
+    Public Function PdfText(ByVal FileName As String) As String
+        Xunit.Assert.True(File.Exists(FileName), FileName)
+        Dim Info As New ProcessStartInfo("pdftotext", "-layout """ & FileName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using Reader As Process = Process.Start(Info)
+            Dim Text As String = Reader.StandardOutput.ReadToEnd()
+            Reader.WaitForExit()
+            Return Text
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Runs Job with a stand-in xdg-open first on PATH, and gives the file it was asked to open
+    ''' (waiting for it up to Seconds), or "" when none.
+    ''' </summary>
+    Public Function OpenedInViewer(ByVal Job As Action, Optional ByVal Seconds As Integer = 20) As String
+        Dim Bin As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "viewer" & Guid.NewGuid.ToString("N"))).FullName
+        Dim Opened As String = Path.Combine(Bin, "opened.txt")
+        File.WriteAllText(Path.Combine(Bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & Opened & """" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(Bin, "xdg-open") & """").WaitForExit()
+        Dim OldPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", Bin & ":" & OldPath)
+        Try
+            Job()
+            WaitFor(Function() File.Exists(Opened) AndAlso File.ReadAllText(Opened).Length > 0, Seconds)
+            Return If(File.Exists(Opened), File.ReadAllText(Opened).Trim(), "")
+        Finally
+            Environment.SetEnvironmentVariable("PATH", OldPath)
+            Directory.Delete(Bin, True)
+        End Try
+    End Function
+
     ''' <summary>Closes the modal message boxes and dialogs of Mono's WinForms that a job opens.</summary>
     Private Sub Closer_Tick(sender As Object, e As EventArgs) Handles Closer.Tick
         For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()

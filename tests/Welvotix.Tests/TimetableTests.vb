@@ -304,9 +304,7 @@ Public Class TimetableTests
         Try
             Dim FileName = Path.Combine(NewFolder(), "spring.pdf")
             WithForm(FileDialog(FileName), Sub() T.SaveAsPDFToolStripMenuItem.PerformClick())
-            Dim Reader = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & FileName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim Lines = Reader.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim).ToList()
-            Reader.WaitForExit()
+            Dim Lines = PdfText(FileName).Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim).ToList()
             Assert.Equal("Spring Ball", Lines(0))
             Assert.Matches("^Item\s+Time\s+Name\s+Dances\s+Round\s+Entries\s+Heats\s+Recall$", Lines(1))
             ' Every row in the grid's order, with its cells in the grid's order.
