@@ -42,7 +42,9 @@ Module Subs
     Public EventsPath As String = Path.Combine(WelvotixPath, "Events")
     Public ResultsPath As String = Path.Combine(WelvotixPath, "Results")
     Public ResultsFolder As String = ResultsPath
-    Public HelpFile As String = Path.Combine(Path.GetDirectoryName(GetType(Subs).Assembly.Location), "Welvotix.htm")
+    ''' <summary>The folder of the program, where the files that ship with it lie.</summary>
+    Public ReadOnly ProgramFolder As String = Path.GetDirectoryName(GetType(Subs).Assembly.Location)
+    Public HelpFile As String = Path.Combine(ProgramFolder, "Welvotix.htm")
     Public ReadOnly Property LogFile As String
         Get
             Return Path.Combine(WelvotixPath, "Errors.log")

@@ -73,7 +73,7 @@ Partial Friend Class frmMain
     Private Sub WiFiScannerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles WiFiScannerToolStripMenuItem.Click
         Dim MethodName As MethodBase = New StackFrame().GetMethod()
         Try
-            Dim Scanner As String = Path.Combine(My.Application.Info.DirectoryPath, "Scanner.exe")
+            Dim Scanner As String = Path.Combine(ProgramFolder, "Scanner.exe")
             If Environment.OSVersion.Platform = PlatformID.Unix Then
                 Process.Start("mono", """" & Scanner & """")
             Else

@@ -116,7 +116,7 @@ Partial Friend Class frmMain
 
     ''' <summary>A data file of the tests: they ship beside the program.</summary>
     Private Function TestFile(ByVal Name As String) As String
-        Return Path.Combine(Path.GetDirectoryName(GetType(Subs).Assembly.Location), Name)
+        Return Path.Combine(ProgramFolder, Name)
     End Function
 
 End Class
