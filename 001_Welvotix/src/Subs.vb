@@ -86,9 +86,10 @@ Module Subs
         Directory.CreateDirectory(ResultsPath)
         SerialNumber = GetVolumeNumber(Nothing)
         Do Until LicenceIsAccepted()
-            Dim Licence As New frmLicence
-            Licence.ShowDialog()
-            If Licence.Cancel Then Return False
+            Using Licence As New frmLicence
+                Licence.ShowDialog()
+                If Licence.Cancel Then Return False
+            End Using
             If DemoMode Then
                 UserName = "Guest"
                 LicenceNumber = "Demonstration Mode"

@@ -78,6 +78,8 @@ Partial Friend Class frmMain
                     If GetFinalSheetSummaryFinalPosition(Me, CompNumber, Other) < GetFinalSheetSummaryFinalPosition(Me, CompNumber, Couple) Then Above += 1
                 Next
                 SetFinalSheetSummaryAnnouncedPosition(Me, CompNumber, Couple, Above + 1)
+                ' In a grade-points competition the couples placed first gain the grade point.
+                SetFinalSheetSummaryGradePoint(Me, CompNumber, Couple, GetCompGradePoints(Me, CompNumber) AndAlso Above = 0)
             Next
 
             CreateAllFinalPDFs(Me, CompNumber, AdjLetters, Test)

@@ -226,16 +226,26 @@ Public Class FinalTests
     End Sub
 
     <Fact>
-    Public Sub GradePointsShowTheCouplesWhoseFinalSheetHoldsOne()
+    Public Sub PlacingAGradePointsFinalGivesItsWinnerTheGradePoint()
         Dim Main As frmMain = StartFinals()
-        Dim Comp As Integer = AddFinal(Main, "Juvenile Solo", "WT", 11, 3)
-        AddFinal(Main, "Adult Solo", "WT", 31, 2)
+        Dim Comp As Integer = AddFinal(Main, "Open Ballroom", "WT", 11, 6)
+        Dim Other As Integer = AddFinal(Main, "Adult Ballroom", "WT", 31, 6)
         SetCompGradePoints(Main, Comp, True)
-        SetFinalSheetSummaryGradePoint(Main, Comp, 2, True)
+        For Each Final As Integer In {Comp, Other}
+            SetMarks(Main, Final, Waltz, Tango)
+            Main.CalculateFinal(Final, "ABCDE", True)
+        Next
+
+        Dim GradePoint As Boolean
+        Assert.Equal({True, False, False, False, False, False}, Enumerable.Range(1, 6).Select(Function(i) GetFinalSheetSummaryGradePoint(Main, Comp, i, GradePoint) AndAlso GradePoint))
+        Assert.All(Enumerable.Range(1, 6), Sub(i) Assert.False(GetFinalSheetSummaryGradePoint(Main, Other, i, GradePoint) AndAlso GradePoint))
+        Assert.Matches(InOrder("GP", "1st => 11 Couple 11", "2nd => 16"), PdfText("Open Ballroom - Final (" & Comp & ").pdf"))
+        Assert.Single(Regex.Matches(PdfText("Open Ballroom - Final (" & Comp & ").pdf"), "GP"))
+        Assert.DoesNotContain("GP", PdfText("Adult Ballroom - Final (" & Other & ").pdf"))
         Main.mnuLostLives.PerformClick()
-        Dim Shown As String = TestSetup.Messages.Single(Function(m) m.StartsWith("Grade Points: "))
-        Assert.Contains("Juvenile Solo: 12", Shown)
-        Assert.DoesNotContain("Adult Solo", Shown)
+        Dim Shown As String = TestSetup.Messages.Last(Function(m) m.StartsWith("Grade Points: "))
+        Assert.Contains("Open Ballroom: 11", Shown)
+        Assert.DoesNotContain("Adult Ballroom", Shown)
     End Sub
 
 #Region "Helpers"
