@@ -9,6 +9,19 @@ Public Class frmGetMarks
     ''' <summary>Set by the caller before the form is shown.</summary>
     Public Property CompNumber As Integer = -1
     Public Property AdjLetters As String = ""
+    ''' <summary>The round goes to the judges' EasyPads, its entries in NoOfHeats heats.</summary>
+    Public Property UsingEasyPad As Boolean = False
+    Public Property NoOfHeats As Integer = 0
+    Public Property Recalling As Integer = 0
+
+    Private WithEvents tmrComms As New Timer With {.Interval = 100}
+    Private MonitorComms As frmMonitorComms
+    ''' <summary>The judge number of each row, and the rows whose pads were connected at the start.</summary>
+    Private AdjNumbers() As Integer
+    Private PadRows As New List(Of Integer)
+    ''' <summary>The dance and heat on the pads now, and the rows whose pads have answered it.</summary>
+    Private PadDance As Integer = 0, PadHeat As Integer = 0
+    Private Answered As New HashSet(Of Integer)
 
     Private Sub frmGetMarks_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim MethodName As MethodBase = New StackFrame().GetMethod()
@@ -16,7 +29,7 @@ Public Class frmGetMarks
             lblComp.Text = GetCompName(Me, CompNumber) & ", round " & GetCompRound(Me, CompNumber)
 
             ' The numbers dancing, heat by heat as the last recall sheet called them.
-            PutEntriesIntoHeats(CompNumber, GetCompHeatsCount(Me, CompNumber))
+            PutEntriesIntoHeats(CompNumber, If(UsingEasyPad, NoOfHeats, GetCompHeatsCount(Me, CompNumber)))
             Dim Heat As Integer = 0
             lblNumbers.Text = ""
             For Each Number As Integer In NumbersInRound(CompNumber)
@@ -39,6 +52,16 @@ Public Class frmGetMarks
                 grdMarks.Rows.Add(Letter.ToString)
             Next
             If grdMarks.ColumnCount > 1 Then grdMarks.CurrentCell = grdMarks(1, 0)
+
+            If UsingEasyPad Then
+                AdjNumbers = GetCompJudgesNumbers(Me, CompNumber).Split(" "c).Select(Function(Judge) CInt(Val(Judge))).ToArray
+                For Row As Integer = 0 To Math.Min(AdjNumbers.Length, grdMarks.RowCount) - 1
+                    If GetJudgeConnected(Me, AdjNumbers(Row)) Then PadRows.Add(Row)
+                Next
+                MonitorComms = New frmMonitorComms With {.AdjIndexes = GetCompJudgesNumbers(Me, CompNumber), .NVCIndexes = New List(Of Integer), .CompNumber = CompNumber}
+                MonitorComms.Show()
+                tmrComms.Start()
+            End If
         Catch ex As Exception
             LogError(Me, MethodName.Name, ex, True)
         End Try
@@ -77,6 +100,100 @@ Public Class frmGetMarks
         Catch ex As Exception
             LogError(Me, MethodName.Name, ex, True)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Pads: each dance, heat by heat, goes to the judges whose pads are connected as
+    ''' "R:comp:name:dance:dance name:number to recall:entry:entry...". A pad answers
+    ''' "R:comp:dance:entry:entry..." with the numbers its judge recalls; they go into the judge's
+    ''' cell as if typed and are acknowledged with "A:comp". When every pad has answered, the next
+    ''' heat or dance goes out; after the last the pads get "C:comp", and with every judge on a pad
+    ''' the marks are taken as OK takes typed ones. Judges without a pad are typed, then OK.
+    ''' </summary>
+    Private Sub tmrComms_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrComms.Tick
+        Dim MethodName As MethodBase = New StackFrame().GetMethod()
+        Try
+            For Each Row As Integer In PadRows
+                Dim Adj As Integer = AdjNumbers(Row), Message As String = Nothing
+                If Not AdjDataReceived.TryGetValue(Adj, Message) Then Continue For
+                Dim Fields() As String = Message.Split(":"c)
+                ' Anything else is left for whoever it is for
+                If Fields.Length < 2 OrElse Val(Fields(1)) <> CompNumber Then Continue For
+                Select Case Fields(0)
+                    Case "R"
+                        If Fields.Length > 2 AndAlso Val(Fields(2)) = PadDance AndAlso Answered.Add(Row) Then
+                            grdMarks(PadDance, Row).Value = (grdMarks(PadDance, Row).Value & " " & String.Join(" ", Fields.Skip(3))).Trim
+                            Dim Response As String = "A:" & CompNumber
+                            AdjDataToSend.AddOrUpdate(Adj, Response, Function(key, value) Response)
+                            SetJudgeBusy(Me, Adj, False)
+                            SetMonitorCell(Adj, 8, Color.LightGreen)
+                        End If
+                    Case "A"
+                        SetMonitorCell(Adj, 7, Color.LightGreen)
+                    Case "N"
+                        SetMonitorCell(Adj, 7, Color.Yellow)
+                End Select
+                AdjDataReceived.TryRemove(Adj, Message)
+            Next
+
+            ' The next heat or dance waits for every answer, and for the acknowledgements to go
+            If PadDance > 0 And Answered.Count < PadRows.Count Then Exit Sub
+            If PadRows.Any(Function(Row) AdjDataToSend.ContainsKey(AdjNumbers(Row))) Then Exit Sub
+            PadHeat += 1
+            If PadDance = 0 Or PadHeat > Math.Max(NoOfHeats, 1) Then
+                PadDance += 1
+                PadHeat = 1
+            End If
+            If PadDance >= grdMarks.ColumnCount Then
+                Dim AllOnPads As Boolean = PadRows.Count = grdMarks.RowCount
+                ReleasePads()
+                If AllOnPads Then cmdOK.PerformClick()
+                Exit Sub
+            End If
+
+            Dim Line As String = "R:" & CompNumber & ":" & GetCompName(Me, CompNumber) & ":" & PadDance & ":" &
+                DecodeDance(Me, PadDance, Mid(GetCompDances(Me, CompNumber), PadDance, 1), CompNumber, False) & ":" & Recalling
+            For Each Number As Integer In NumbersInRound(CompNumber)
+                If GetCompEntryHeat(Me, CompNumber, Number) = PadHeat Then Line &= ":" & Number
+            Next
+            Answered.Clear()
+            For Each Row As Integer In PadRows
+                AdjDataToSend.AddOrUpdate(AdjNumbers(Row), Line, Function(key, value) Line)
+                SetJudgeBusy(Me, AdjNumbers(Row), True)
+                SetMonitorCell(AdjNumbers(Row), 6, Color.LightGreen)
+                SetMonitorCell(AdjNumbers(Row), 7, Color.White)
+                SetMonitorCell(AdjNumbers(Row), 8, Color.White)
+            Next
+        Catch ex As Exception
+            LogError(Me, MethodName.Name, ex, True)
+        End Try
+    End Sub
+
+    ''' <summary>Columns 6, 7 and 8 of a judge's monitor row: sent, acknowledged, marks in.</summary>
+    Private Sub SetMonitorCell(ByVal Adj As Integer, ByVal Column As Integer, ByVal Colour As Color)
+        For Each MonitorRow As DataGridViewRow In MonitorComms.dgvMonitor.Rows
+            If CInt(MonitorRow.Cells(0).Value) = Adj Then MonitorRow.Cells(Column).Style.BackColor = Colour
+        Next
+    End Sub
+
+    ''' <summary>When the pads are done or the form closes: "C:comp", the judges idle, the monitor closed.</summary>
+    Private Sub ReleasePads()
+        tmrComms.Stop()
+        Dim CloseMessage As String = "C:" & CompNumber, Message As String = Nothing
+        For Each Row As Integer In PadRows
+            AdjDataToSend.AddOrUpdate(AdjNumbers(Row), CloseMessage, Function(key, value) CloseMessage)
+            SetJudgeBusy(Me, AdjNumbers(Row), False)
+            ' What a pad sent for this competition and was not taken is dropped
+            If AdjDataReceived.TryGetValue(AdjNumbers(Row), Message) AndAlso Message.StartsWith("R:" & CompNumber & ":") Then AdjDataReceived.TryRemove(AdjNumbers(Row), Message)
+        Next
+        PadRows.Clear()
+        If MonitorComms IsNot Nothing Then MonitorComms.Close()
+        MonitorComms = Nothing
+        ClearEasypadDictionaries(Me, CompNumber)
+    End Sub
+
+    Private Sub frmGetMarks_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        If UsingEasyPad Then ReleasePads()
     End Sub
 
     ''' <summary>

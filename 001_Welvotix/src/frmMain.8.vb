@@ -10,7 +10,8 @@ Partial Friend Class frmMain
 
     ''' <summary>
     ''' R key and Recall button: the judges and the number to recall (frmInputRound), each judge's
-    ''' marks (frmGetMarks, which writes the recall sheet), then the recall itself.
+    ''' marks (frmGetMarks, typed or from the pads, which writes the recall sheet), then the recall
+    ''' itself.
     ''' </summary>
     Private Sub UserWantsToDoRecall()
         Dim MethodName As MethodBase = New StackFrame().GetMethod()
@@ -18,12 +19,17 @@ Partial Friend Class frmMain
             Dim CompNumber As Integer = GetCompForRecall()
             If CompNumber < 0 Then Exit Sub
 
-            Dim AdjLetters As String = "", Recalling As Integer = 0
+            Dim AdjLetters As String = "", Recalling As Integer = 0, UsingEasyPad As Boolean = False, NoOfHeats As Integer = 0
             ' Later rounds must be judged by as many adjudicators as the first.
-            If Not AskRecallInputs(CompNumber, If(GetCompRound(Me, CompNumber) > 1, GetCompJudgesCount(Me, CompNumber), 0), AdjLetters, Recalling) Then Exit Sub
+            If Not AskRecallInputs(CompNumber, If(GetCompRound(Me, CompNumber) > 1, GetCompJudgesCount(Me, CompNumber), 0), AdjLetters, Recalling, UsingEasyPad, NoOfHeats) Then Exit Sub
 
+            ' Marked on the pads: the round's heats are kept with the competition
+            If UsingEasyPad Then SetCompHeatsCount(Me, CompNumber, NoOfHeats)
             frmGetMarks.CompNumber = CompNumber
             frmGetMarks.AdjLetters = AdjLetters
+            frmGetMarks.UsingEasyPad = UsingEasyPad
+            frmGetMarks.NoOfHeats = NoOfHeats
+            frmGetMarks.Recalling = Recalling
             frmGetMarks.ShowDialog()
             Dim Marked As Boolean = frmGetMarks.DialogResult = DialogResult.OK
             frmGetMarks.Dispose()
@@ -113,9 +119,11 @@ Partial Friend Class frmMain
 
     ''' <summary>
     ''' frmInputRound: False when cancelled. The adjudicator count is kept with the competition for
-    ''' the later rounds and the saved recall sheet.
+    ''' the later rounds and the saved recall sheet. UsingEasyPad and NoOfHeats say whether and in
+    ''' how many heats the round goes to the pads.
     ''' </summary>
-    Private Function AskRecallInputs(ByVal CompNumber As Integer, ByVal RequiredNoOfAdj As Integer, ByRef AdjLetters As String, ByRef Recalling As Integer) As Boolean
+    Private Function AskRecallInputs(ByVal CompNumber As Integer, ByVal RequiredNoOfAdj As Integer, ByRef AdjLetters As String, ByRef Recalling As Integer,
+                                     Optional ByRef UsingEasyPad As Boolean = False, Optional ByRef NoOfHeats As Integer = 0) As Boolean
         frmInputRound.CompNumber = CompNumber
         frmInputRound.RequiredNoOfAdj = RequiredNoOfAdj
         frmInputRound.ShowDialog()
@@ -123,6 +131,8 @@ Partial Friend Class frmMain
         If Accepted Then
             AdjLetters = frmInputRound.txtLetters.Text
             Recalling = frmInputRound.Recalling
+            UsingEasyPad = frmInputRound.UsingEasyPad
+            NoOfHeats = frmInputRound.NoOfHeats
             SetCompJudgesCount(Me, CompNumber, frmInputRound.NoOfAdjudicators)
         End If
         frmInputRound.Dispose()

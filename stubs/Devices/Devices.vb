@@ -8,8 +8,11 @@
 '           the marks "F:<comp>:<dance>:<entry>:<place>:..." from the placing order it is given:
 '           line n of the marks file for dance n, or else a line typed here; an order is entry
 '           numbers, first place first, and "D" after a number disqualifies it. An NVC pad
-'           (options bit 2) only acknowledges. "G:<comp>" sends the marks again, "L" the last
-'           line again, "C:<comp>" ends the competition.
+'           (options bit 2) only acknowledges. A recall's dance and heat
+'           "R:<comp>:<name>:<dance>:<dance name>:<number to recall>:<entry>:..."  ->  "A:<comp>",
+'           then "R:<comp>:<dance>:<entry>:..." with the numbers recalled: those of the heat on
+'           line n of the marks file for dance n, or else a line typed here. "G:<comp>" sends the
+'           marks again, "L" the last line again, "C:<comp>" ends the competition.
 '   host, screen  every line  ->  "ACK".
 ' Usage: mono Devices.exe pad|host|screen 127.0.0.x[:port] [marks file]     (port 5200 if none)
 Imports System.IO
@@ -25,6 +28,8 @@ Module Devices
     Private Writer As StreamWriter
     Private Comp As String = "0", Dance As Integer, Marked As Integer, Options As Integer
     Private LastLine As String = "", MarksLine As String = "", WaitingForOrder As Boolean
+    ''' <summary>The line waiting for marks is a recall's ("R"), and the entries it lists.</summary>
+    Private Recall As Boolean, HeatEntries() As String = {}
 
     Function Main(ByVal Args() As String) As Integer
         If Args.Length < 2 OrElse Not {"pad", "host", "screen"}.Contains(Args(0).ToLower) Then
@@ -35,8 +40,6 @@ Module Devices
         If Args.Length > 2 Then Orders = File.ReadAllLines(Args(2))
         Dim Parts() As String = Args(1).Split(":"c)
         Dim Listener As New TcpListener(IPAddress.Parse(Parts(0)), If(Parts.Length > 1, CInt(Parts(1)), 5200))
-        ' A pad stopped and started again gets its address back at once
-        Listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         ' A pad stopped and started again gets its address back at once
         Listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         Listener.Start()
@@ -95,9 +98,12 @@ Module Devices
             Case "I"
                 If Fields.Length > 1 Then Options = CInt(Val(Fields(1)))
                 Send("I:100:100:" & Comp & ":" & Marked, False)
-            Case "F"
+            Case "F", "R"
                 Comp = Fields(1)
                 Dance = CInt(Val(Fields(3)))
+                Recall = Fields(0) = "R"
+                ' A recall's entries follow the number to recall; a final's each have a 0 after it
+                HeatEntries = If(Recall, Fields.Skip(6), Fields.Skip(5).Where(Function(Field, Index) Index Mod 2 = 0)).ToArray
                 Marked = 0
                 MarksLine = ""
                 Send("A:" & Comp)
@@ -106,8 +112,7 @@ Module Devices
                     SendMarks(Orders((Dance - 1) Mod Orders.Length))
                 Else
                     WaitingForOrder = True
-                    Dim Entries = Enumerable.Range(0, (Fields.Length - 5) \ 2).Select(Function(i) Fields(5 + 2 * i))
-                    Console.WriteLine("Type the placing order for " & Fields(4) & " (" & String.Join(" ", Entries) & "):")
+                    Console.WriteLine(If(Recall, "Type the numbers recalled in ", "Type the placing order for ") & Fields(4) & " (" & String.Join(" ", HeatEntries) & "):")
                 End If
             Case "G"
                 If MarksLine.Length > 0 Then Send(MarksLine)
@@ -122,10 +127,15 @@ Module Devices
 
     Private Sub SendMarks(ByVal Order As String)
         Dim Entries() As String = Order.Split({" "c, ","c, vbTab}, StringSplitOptions.RemoveEmptyEntries)
-        MarksLine = "F:" & Comp & ":" & Dance
-        For Place As Integer = 1 To Entries.Length
-            MarksLine &= ":" & Entries(Place - 1).ToUpper & ":" & Place
-        Next
+        If Recall Then
+            Entries = Entries.Where(Function(Entry) HeatEntries.Contains(Entry)).ToArray
+            MarksLine = "R:" & Comp & ":" & Dance & String.Concat(Entries.Select(Function(Entry) ":" & Entry))
+        Else
+            MarksLine = "F:" & Comp & ":" & Dance
+            For Place As Integer = 1 To Entries.Length
+                MarksLine &= ":" & Entries(Place - 1).ToUpper & ":" & Place
+            Next
+        End If
         Marked = Entries.Length
         WaitingForOrder = False
         Send(MarksLine)

@@ -109,6 +109,58 @@ Public Class NetworkTests
     End Sub
 
     <Fact>
+    Public Sub ARecallInTwoHeatsIsMarkedOnThePads()
+        Dim Main As Welvotix.frmMain = ShowMainWindow()
+        Welvotix.Subs.EventFileName = Path.Combine(Welvotix.Subs.EventsPath, "PadRecall.ecx")
+        Dim CompNumber As Integer = AddNewCompetition(Nothing, "Juvenile Ballroom", 0, 0, "WT")
+        For Number As Integer = 1 To 12
+            AddEntry(Nothing, CompNumber, Number.ToString, "", False)
+        Next
+        ' Line n: the numbers the judge recalls in dance n. 1 has 6 marks, 2 and 4-6 have 5, 3 has 4.
+        Dim Marks()() As String = {New String() {"1 2 3 4 5 7", "1 2 3 4 6 8"}, New String() {"1 2 3 5 6 9", "1 2 4 5 6 10"}, New String() {"1 2 4 5 6 11", "1 3 4 5 6 12"}}
+        For Adj As Integer = 1 To 3
+            Dim MarksFile As String = Path.GetTempFileName()
+            File.WriteAllLines(MarksFile, Marks(Adj - 1))
+            SetJudgeIPaddress(Nothing, Adj, StartDevice("pad", "127.0.0." & (Adj + 1), MarksFile).Address)
+        Next
+        Assert.True(WaitFor(Function() AnyJudgeIsConnected(Nothing, "1") And AnyJudgeIsConnected(Nothing, "2") And AnyJudgeIsConnected(Nothing, "3")), "pads not connected")
+        Main.UpdateDataGridViewFromComps()
+        Main.GetDisplayedDataGridView().Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells(0).Value) = CompNumber).Selected = True
+
+        ' The user's part: three adjudicators, recall 6, two heats; the pads do the rest
+        Dim Clicker As New Timer With {.Interval = 100}
+        AddHandler Clicker.Tick, Sub()
+                                     Dim Input = Application.OpenForms.OfType(Of Welvotix.frmInputRound).FirstOrDefault(Function(f) f.Visible)
+                                     If Input Is Nothing Then Exit Sub
+                                     Clicker.Stop()
+                                     Input.txtNoOfAdj.Focus()
+                                     Input.txtNoOfAdj.Text = "3"
+                                     Input.txtLetters.Focus()
+                                     Input.txtNoToBeRecalled.Focus()
+                                     Input.txtNoToBeRecalled.Text = "6"
+                                     Input.txtHeats.Text = "2"
+                                     Input.cmdOK.PerformClick()
+                                 End Sub
+        Clicker.Start()
+        Main.btnRecall.PerformClick()
+        Clicker.Dispose()
+
+        Assert.Equal({1, 2, 3, 4, 5, 6}, GetCompEntries(Nothing, CompNumber).Where(Function(Entry) Entry.Value.Round = 2).Select(Function(Entry) Entry.Key).OrderBy(Function(n) n))
+        For Adj As Integer = 1 To 3
+            Assert.True(Devices(Adj - 1).Printed("< R:" & CompNumber & ":Juvenile Ballroom:2:Tango:6:7:8:9:10:11:12"))
+            Assert.True(WaitFor(Function() Devices(Adj - 1).Printed("< C:" & CompNumber)))
+            For Dance As Integer = 1 To 2
+                For Number As Integer = 1 To 12
+                    Dim Mark As Boolean
+                    GetRecallSheetMarkByNumber(Nothing, CompNumber, Number, Dance, Adj, Mark)
+                    Assert.Equal(Marks(Adj - 1)(Dance - 1).Split(" "c).Contains(Number.ToString), Mark)
+                Next
+            Next
+        Next
+        Assert.False(GetJudgeBusy(Nothing, 1))
+    End Sub
+
+    <Fact>
     Public Sub AStoppedPadIsDisconnectedAndGetsWhatWaitedWhenBack()
         ShowMainWindow()
         Dim Pad As Device = StartDevice("pad", "127.0.0.2")
