@@ -151,8 +151,9 @@ Public Class frmGetMarks
                 Exit Sub
             End If
 
-            Dim Line As String = "R:" & CompNumber & ":" & GetCompName(Me, CompNumber) & ":" & PadDance & ":" &
-                DecodeDance(Me, PadDance, Mid(GetCompDances(Me, CompNumber), PadDance, 1), CompNumber, False) & ":" & Recalling
+            Dim DanceName As String = DecodeDance(Me, PadDance, Mid(GetCompDances(Me, CompNumber), PadDance, 1), CompNumber, False)
+            Dim Line As String = "R:" & CompNumber & ":" & GetCompName(Me, CompNumber) & ":" & PadDance & ":" & DanceName & ":" & Recalling
+            MonitorComms.lblDance.Text = (DanceName & " heat " & PadHeat).Trim
             For Each Number As Integer In NumbersInRound(CompNumber)
                 If GetCompEntryHeat(Me, CompNumber, Number) = PadHeat Then Line &= ":" & Number
             Next
