@@ -122,6 +122,7 @@ Public Class NetworkTests
             Dim MarksFile As String = Path.GetTempFileName()
             File.WriteAllLines(MarksFile, Marks(Adj - 1))
             SetJudgeIPaddress(Nothing, Adj, StartDevice("pad", "127.0.0." & (Adj + 1), MarksFile).Address)
+            File.Delete(MarksFile)
         Next
         Assert.True(WaitFor(Function() AnyJudgeIsConnected(Nothing, "1") And AnyJudgeIsConnected(Nothing, "2") And AnyJudgeIsConnected(Nothing, "3")), "pads not connected")
         Main.UpdateDataGridViewFromComps()
