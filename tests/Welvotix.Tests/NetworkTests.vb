@@ -129,11 +129,12 @@ Public Class NetworkTests
         Main.GetDisplayedDataGridView().Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells(0).Value) = CompNumber).Selected = True
 
         ' The user's part: three adjudicators, recall 6, two heats; the pads do the rest
-        Dim Clicker As New Timer With {.Interval = 100}
+        Dim Clicker As New Timer With {.Interval = 100}, GiveUp As Date = Now.AddSeconds(30)
         AddHandler Clicker.Tick, Sub()
+                                     ' Marks the pads never finish are cancelled, and the test fails below
+                                     If Now > GiveUp Then Application.OpenForms.OfType(Of Welvotix.frmGetMarks).ToList.ForEach(Sub(Marking) Marking.cmdCancel.PerformClick())
                                      Dim Input = Application.OpenForms.OfType(Of Welvotix.frmInputRound).FirstOrDefault(Function(f) f.Visible)
                                      If Input Is Nothing Then Exit Sub
-                                     Clicker.Stop()
                                      Input.txtNoOfAdj.Focus()
                                      Input.txtNoOfAdj.Text = "3"
                                      Input.txtLetters.Focus()
