@@ -20,7 +20,7 @@ Public Class frmGetMarks
     Private AdjNumbers() As Integer
     Private PadRows As New List(Of Integer)
     ''' <summary>The dance and heat on the pads now, and the rows whose pads have answered it.</summary>
-    Private PadDance As Integer = 0, PadHeat As Integer = 0
+    Private PadDance As Integer = 0, PadHeat As Integer = 0, PadLine As String
     Private Answered As New HashSet(Of Integer)
 
     Private Sub frmGetMarks_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -59,7 +59,6 @@ Public Class frmGetMarks
                     If GetJudgeConnected(Me, AdjNumbers(Row)) Then PadRows.Add(Row)
                 Next
                 MonitorComms = New frmMonitorComms With {.AdjIndexes = GetCompJudgesNumbers(Me, CompNumber), .NVCIndexes = New List(Of Integer), .CompNumber = CompNumber}
-                MonitorComms.Show()
                 tmrComms.Start()
             End If
         Catch ex As Exception
@@ -109,10 +108,15 @@ Public Class frmGetMarks
     ''' cell as if typed and are acknowledged with "A:comp". When every pad has answered, the next
     ''' heat or dance goes out; after the last the pads get "C:comp", and with every judge on a pad
     ''' the marks are taken as OK takes typed ones. Judges without a pad are typed, then OK.
+    ''' The monitor's menu works as in a final: a judge skipped there gets "C:comp" and counts as
+    ''' answered for the rest of the recall, its marks typed; a judge re-sent the heat loses what
+    ''' it had answered for it.
     ''' </summary>
     Private Sub tmrComms_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrComms.Tick
         Dim MethodName As MethodBase = New StackFrame().GetMethod()
         Try
+            ' Shown once the dialog runs: under Mono a form shown while the dialog loads is disabled with the others
+            If PadDance = 0 Then MonitorComms.Show()
             For Each Row As Integer In PadRows
                 Dim Adj As Integer = AdjNumbers(Row), Message As String = Nothing
                 If Not AdjDataReceived.TryGetValue(Adj, Message) Then Continue For
@@ -121,7 +125,9 @@ Public Class frmGetMarks
                 If Fields.Length < 2 OrElse Val(Fields(1)) <> CompNumber Then Continue For
                 Select Case Fields(0)
                     Case "R"
-                        If Fields.Length > 2 AndAlso Val(Fields(2)) = PadDance AndAlso Answered.Add(Row) Then
+                        ' An answer holding numbers of another heat is one for a heat already taken
+                        Dim ThisHeat As Boolean = Fields.Skip(3).All(Function(Number) GetCompEntryHeat(Me, CompNumber, CInt(Val(Number))) = PadHeat)
+                        If Fields.Length > 2 AndAlso Val(Fields(2)) = PadDance AndAlso ThisHeat AndAlso Answered.Add(Row) Then
                             grdMarks(PadDance, Row).Value = (grdMarks(PadDance, Row).Value & " " & String.Join(" ", Fields.Skip(3))).Trim
                             Dim Response As String = "A:" & CompNumber
                             AdjDataToSend.AddOrUpdate(Adj, Response, Function(key, value) Response)
@@ -135,6 +141,25 @@ Public Class frmGetMarks
                 End Select
                 AdjDataReceived.TryRemove(Adj, Message)
             Next
+
+            ' Asked for on the monitor's menu
+            Dim Asked As Integer
+            If FromEasypadGetLastMessage.TryRemove(CompNumber, Asked) Then AdjDataToSend.AddOrUpdate(Asked, "L", Function(key, value) "L")
+            If FromEasypadVibrate.TryRemove(CompNumber, Asked) Then AdjDataToSend.AddOrUpdate(Asked, "V", Function(key, value) "V")
+            Dim Grab As String = "G:" & CompNumber, CloseMessage As String = "C:" & CompNumber
+            If FromEasypadGrabMarks.TryRemove(CompNumber, Asked) Then AdjDataToSend.AddOrUpdate(Asked, Grab, Function(key, value) Grab)
+            ' Skip gives the judge's row, counted from 1
+            If FromEasypadSkipJudge.TryRemove(CompNumber, Asked) AndAlso PadRows.Remove(Asked - 1) Then
+                Answered.Remove(Asked - 1)
+                AdjDataToSend.AddOrUpdate(AdjNumbers(Asked - 1), CloseMessage, Function(key, value) CloseMessage)
+                SetJudgeBusy(Me, AdjNumbers(Asked - 1), False)
+                SetMonitorCell(AdjNumbers(Asked - 1), 8, Color.LightGreen)
+            End If
+            If FromEasypadReSendDance.TryRemove(CompNumber, Asked) AndAlso PadRows.Contains(Array.IndexOf(AdjNumbers, Asked)) Then
+                Dim Row As Integer = Array.IndexOf(AdjNumbers, Asked)
+                If Answered.Remove(Row) Then grdMarks(PadDance, Row).Value = String.Join(" ", CStr(grdMarks(PadDance, Row).Value & "").Split(" "c).Where(Function(Number) GetCompEntryHeat(Me, CompNumber, CInt(Val(Number))) <> PadHeat))
+                SendHeat(Row)
+            End If
 
             ' The next heat or dance waits for every answer, and for the acknowledgements to go
             If PadDance > 0 And Answered.Count < PadRows.Count Then Exit Sub
@@ -152,22 +177,27 @@ Public Class frmGetMarks
             End If
 
             Dim DanceName As String = DecodeDance(Me, PadDance, Mid(GetCompDances(Me, CompNumber), PadDance, 1), CompNumber, False)
-            Dim Line As String = "R:" & CompNumber & ":" & GetCompName(Me, CompNumber) & ":" & PadDance & ":" & DanceName & ":" & Recalling
+            PadLine = "R:" & CompNumber & ":" & GetCompName(Me, CompNumber) & ":" & PadDance & ":" & DanceName & ":" & Recalling
             MonitorComms.lblDance.Text = (DanceName & " heat " & PadHeat).Trim
             For Each Number As Integer In NumbersInRound(CompNumber)
-                If GetCompEntryHeat(Me, CompNumber, Number) = PadHeat Then Line &= ":" & Number
+                If GetCompEntryHeat(Me, CompNumber, Number) = PadHeat Then PadLine &= ":" & Number
             Next
             Answered.Clear()
             For Each Row As Integer In PadRows
-                AdjDataToSend.AddOrUpdate(AdjNumbers(Row), Line, Function(key, value) Line)
-                SetJudgeBusy(Me, AdjNumbers(Row), True)
-                SetMonitorCell(AdjNumbers(Row), 6, Color.LightGreen)
-                SetMonitorCell(AdjNumbers(Row), 7, Color.White)
-                SetMonitorCell(AdjNumbers(Row), 8, Color.White)
+                SendHeat(Row)
             Next
         Catch ex As Exception
             LogError(Me, MethodName.Name, ex, True)
         End Try
+    End Sub
+
+    ''' <summary>The heat on the pads now to one row's pad, the judge busy and its monitor cells reset.</summary>
+    Private Sub SendHeat(ByVal Row As Integer)
+        AdjDataToSend.AddOrUpdate(AdjNumbers(Row), PadLine, Function(key, value) PadLine)
+        SetJudgeBusy(Me, AdjNumbers(Row), True)
+        SetMonitorCell(AdjNumbers(Row), 6, Color.LightGreen)
+        SetMonitorCell(AdjNumbers(Row), 7, Color.White)
+        SetMonitorCell(AdjNumbers(Row), 8, Color.White)
     End Sub
 
     ''' <summary>Columns 6, 7 and 8 of a judge's monitor row: sent, acknowledged, marks in.</summary>
