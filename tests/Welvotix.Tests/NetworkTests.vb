@@ -108,31 +108,46 @@ Public Class NetworkTests
         Assert.True(GetJudgePingCount(Nothing, 1) > 0)
     End Sub
 
-    <Fact>
-    Public Sub ARecallInTwoHeatsIsMarkedOnThePads()
-        Dim Main As Welvotix.frmMain = ShowMainWindow()
-        Welvotix.Subs.EventFileName = Path.Combine(Welvotix.Subs.EventsPath, "PadRecall.ecx")
-        Dim CompNumber As Integer = AddNewCompetition(Nothing, "Juvenile Ballroom", 0, 0, "WT")
+    ''' <summary>Line n of judge i's marks: the numbers recalled in dance n. 1 has 6 marks, 2 and 4-6 have 5, 3 has 4.</summary>
+    Private Shared ReadOnly RecallMarks()() As String = {New String() {"1 2 3 4 5 7", "1 2 3 4 6 8"}, New String() {"1 2 3 5 6 9", "1 2 4 5 6 10"}, New String() {"1 2 4 5 6 11", "1 3 4 5 6 12"}}
+    Private ReadOnly Pads As New Dictionary(Of Integer, Device)
+
+    ''' <summary>A two-dance (WT) competition of the couples 1 to 12, in its first round.</summary>
+    Private Shared Function MakeRecall(ByVal Name As String) As Integer
+        Dim CompNumber As Integer = AddNewCompetition(Nothing, Name, 0, 0, "WT")
         For Number As Integer = 1 To 12
             AddEntry(Nothing, CompNumber, Number.ToString, "", False)
         Next
-        ' Line n: the numbers the judge recalls in dance n. 1 has 6 marks, 2 and 4-6 have 5, 3 has 4.
-        Dim Marks()() As String = {New String() {"1 2 3 4 5 7", "1 2 3 4 6 8"}, New String() {"1 2 3 5 6 9", "1 2 4 5 6 10"}, New String() {"1 2 4 5 6 11", "1 3 4 5 6 12"}}
-        For Adj As Integer = 1 To 3
-            Dim MarksFile As String = Path.GetTempFileName()
-            File.WriteAllLines(MarksFile, Marks(Adj - 1))
-            SetJudgeIPaddress(Nothing, Adj, StartDevice("pad", "127.0.0." & (Adj + 1), MarksFile).Address)
-            File.Delete(MarksFile)
-        Next
-        Assert.True(WaitFor(Function() AnyJudgeIsConnected(Nothing, "1") And AnyJudgeIsConnected(Nothing, "2") And AnyJudgeIsConnected(Nothing, "3")), "pads not connected")
+        Return CompNumber
+    End Function
+
+    ''' <summary>Judge Adj's pad, at the address it had before if any: answering from its RecallMarks, or waiting for typed lines.</summary>
+    Private Function StartPad(ByVal Adj As Integer, ByVal FromFile As Boolean) As Device
+        Dim MarksFile As String = If(FromFile, Path.GetTempFileName(), "")
+        If FromFile Then File.WriteAllLines(MarksFile, RecallMarks(Adj - 1))
+        Pads(Adj) = StartDevice("pad", If(Pads.ContainsKey(Adj), Pads(Adj).Address, "127.0.0." & (Adj + 1)), MarksFile)
+        If FromFile Then File.Delete(MarksFile)
+        SetJudgeIPaddress(Nothing, Adj, Pads(Adj).Address)
+        Return Pads(Adj)
+    End Function
+
+    ''' <summary>
+    ''' The Recall button on the competition, frmInputRound answered as the user does (three
+    ''' adjudicators, recall 6, two heats), then while the marks are taken each step's action once
+    ''' its condition holds. Marks never finished are cancelled, so the test fails instead of waiting.
+    ''' </summary>
+    Private Shared Sub RecallOnPads(ByVal Main As Welvotix.frmMain, ByVal CompNumber As Integer, ParamArray Steps() As Tuple(Of Func(Of Boolean), Action))
         Main.UpdateDataGridViewFromComps()
         Main.GetDisplayedDataGridView().Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells(0).Value) = CompNumber).Selected = True
-
-        ' The user's part: three adjudicators, recall 6, two heats; the pads do the rest
-        Dim Clicker As New Timer With {.Interval = 100}, GiveUp As Date = Now.AddSeconds(30)
+        Dim Pending As New Queue(Of Tuple(Of Func(Of Boolean), Action))(Steps)
+        Dim Clicker As New Timer With {.Interval = 100}, GiveUp As Date = Now.AddSeconds(60)
         AddHandler Clicker.Tick, Sub()
-                                     ' Marks the pads never finish are cancelled, and the test fails below
                                      If Now > GiveUp Then Application.OpenForms.OfType(Of Welvotix.frmGetMarks).ToList.ForEach(Sub(Marking) Marking.cmdCancel.PerformClick())
+                                     If Pending.Count > 0 AndAlso Application.OpenForms.OfType(Of Welvotix.frmGetMarks).Any AndAlso Pending.Peek.Item1.Invoke() Then
+                                         Clicker.Stop()
+                                         Pending.Dequeue.Item2.Invoke()
+                                         Clicker.Start()
+                                     End If
                                      Dim Input = Application.OpenForms.OfType(Of Welvotix.frmInputRound).FirstOrDefault(Function(f) f.Visible)
                                      If Input Is Nothing Then Exit Sub
                                      Input.txtNoOfAdj.Focus()
@@ -146,20 +161,111 @@ Public Class NetworkTests
         Clicker.Start()
         Main.btnRecall.PerformClick()
         Clicker.Dispose()
+    End Sub
+
+    Private Shared Function RecallStep(ByVal Condition As Func(Of Boolean), ByVal Action As Action) As Tuple(Of Func(Of Boolean), Action)
+        Return Tuple.Create(Condition, Action)
+    End Function
+
+    ''' <summary>Every judge's recall sheet marks are those of RecallMarks.</summary>
+    Private Shared Sub AssertRecallSheetHoldsTheMarks(ByVal CompNumber As Integer)
+        For Adj As Integer = 1 To 3
+            For Dance As Integer = 1 To 2
+                For Number As Integer = 1 To 12
+                    Dim Mark As Boolean
+                    GetRecallSheetMarkByNumber(Nothing, CompNumber, Number, Dance, Adj, Mark)
+                    Assert.Equal(RecallMarks(Adj - 1)(Dance - 1).Split(" "c).Contains(Number.ToString), Mark)
+                Next
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Chooses an item of the pad monitor's menu on judge Adj's row, as a right click there does.</summary>
+    Private Shared Sub OnMonitor(ByVal Adj As Integer, ByVal Item As Func(Of Welvotix.frmMonitorComms, ToolStripMenuItem))
+        Dim Monitor As Welvotix.frmMonitorComms = Application.OpenForms.OfType(Of Welvotix.frmMonitorComms).Single
+        Monitor.dgvMonitor.CurrentCell = Monitor.dgvMonitor(1, Adj - 1)
+        Item(Monitor).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ARecallInTwoHeatsIsMarkedOnThePads()
+        Dim Main As Welvotix.frmMain = ShowMainWindow()
+        Welvotix.Subs.EventFileName = Path.Combine(Welvotix.Subs.EventsPath, "PadRecall.ecx")
+        Dim CompNumber As Integer = MakeRecall("Juvenile Ballroom")
+        For Adj As Integer = 1 To 3
+            StartPad(Adj, True)
+        Next
+        Assert.True(WaitFor(Function() AnyJudgeIsConnected(Nothing, "1") And AnyJudgeIsConnected(Nothing, "2") And AnyJudgeIsConnected(Nothing, "3")), "pads not connected")
+
+        ' The user's part is frmInputRound; the pads do the rest
+        RecallOnPads(Main, CompNumber)
 
         Assert.Equal({1, 2, 3, 4, 5, 6}, GetCompEntries(Nothing, CompNumber).Where(Function(Entry) Entry.Value.Round = 2).Select(Function(Entry) Entry.Key).OrderBy(Function(n) n))
         For Adj As Integer = 1 To 3
             Assert.True(Devices(Adj - 1).Printed("< R:" & CompNumber & ":Juvenile Ballroom:2:Tango:6:7:8:9:10:11:12"))
             Assert.True(WaitFor(Function() Devices(Adj - 1).Printed("< C:" & CompNumber)))
-            For Dance As Integer = 1 To 2
-                For Number As Integer = 1 To 12
-                    Dim Mark As Boolean
-                    GetRecallSheetMarkByNumber(Nothing, CompNumber, Number, Dance, Adj, Mark)
-                    Assert.Equal(Marks(Adj - 1)(Dance - 1).Split(" "c).Contains(Number.ToString), Mark)
-                Next
-            Next
         Next
+        AssertRecallSheetHoldsTheMarks(CompNumber)
         Assert.False(GetJudgeBusy(Nothing, 1))
+    End Sub
+
+    <Fact>
+    Public Sub APadThatDropsDuringARecallIsSkippedOrResentItsHeat()
+        Dim Main As Welvotix.frmMain = ShowMainWindow()
+        Welvotix.Subs.EventFileName = Path.Combine(Welvotix.Subs.EventsPath, "PadDrop.ecx")
+        Dim Skipped As Integer = MakeRecall("Juvenile Ballroom"), Resent As Integer = MakeRecall("Junior Ballroom")
+        Dim A As Device = StartPad(1, True), B As Device = StartPad(2, True), C As Device = StartPad(3, False)
+        Assert.True(WaitFor(Function() AnyJudgeIsConnected(Nothing, "1") And AnyJudgeIsConnected(Nothing, "2") And AnyJudgeIsConnected(Nothing, "3")), "pads not connected")
+
+        ' C drops before it answers the first heat and is skipped, its marks then typed. Before
+        ' that A's marks are grabbed and A is re-sent the heat it answered, B vibrated and asked
+        ' for its last line: nothing a pad sends twice is counted twice.
+        Dim MonitorTakesInput As Boolean, AMarks As String() = Nothing
+        Dim XplatUI As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+        RecallOnPads(Main, Skipped,
+            RecallStep(Function() C.Printed("Type the numbers") And A.Printed("< A:" & Skipped) And B.Printed("< A:" & Skipped),
+                       Sub()
+                           Dim Shown As Form = Application.OpenForms.OfType(Of Welvotix.frmMonitorComms).Single
+                           MonitorTakesInput = CBool(XplatUI.GetMethod("IsEnabled", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Shown.Handle}))
+                           OnMonitor(1, Function(Monitor) Monitor.GrabTheMarksToolStripMenuItem)
+                           OnMonitor(2, Function(Monitor) Monitor.VibrateToolStripMenuItem)
+                       End Sub),
+            RecallStep(Function() A.Count("> R:") = 2 And B.Printed("< V"),
+                       Sub()
+                           OnMonitor(1, Function(Monitor) Monitor.ResendDanceToolStripMenuItem)
+                           OnMonitor(2, Function(Monitor) Monitor.ResendLastToolStripMenuItem)
+                       End Sub),
+            RecallStep(Function() A.Count("> R:") = 3 And B.Count("> R:") = 2,
+                       Sub()
+                           C.Proc.Kill()
+                           OnMonitor(3, Function(Monitor) Monitor.SkipJudgeToolStripMenuItem)
+                       End Sub),
+            RecallStep(Function() A.Printed("< C:" & Skipped) And B.Printed("< C:" & Skipped),
+                       Sub()
+                           Dim Marking As Welvotix.frmGetMarks = Application.OpenForms.OfType(Of Welvotix.frmGetMarks).Single
+                           AMarks = {CStr(Marking.grdMarks(1, 0).Value), CStr(Marking.grdMarks(2, 0).Value)}
+                           Marking.grdMarks(1, 2).Value = RecallMarks(2)(0)
+                           Marking.grdMarks(2, 2).Value = RecallMarks(2)(1)
+                           Marking.cmdOK.PerformClick()
+                       End Sub))
+        Assert.True(MonitorTakesInput, "the monitor is disabled while the marks are taken")
+        Assert.Equal(RecallMarks(0), AMarks)
+        Assert.False(C.Printed("< R:" & Skipped & ":Juvenile Ballroom:1:Waltz:6:7:8:9:10:11:12"))
+        AssertRecallSheetHoldsTheMarks(Skipped)
+
+        ' C waits again, drops, and comes back answering from its file: re-sent its heat, the
+        ' recall finishes by itself
+        C = StartPad(3, False)
+        Assert.True(WaitFor(Function() C.Printed("connected from")))
+        RecallOnPads(Main, Resent,
+            RecallStep(Function() C.Printed("Type the numbers"),
+                       Sub()
+                           C.Proc.Kill()
+                           C = StartPad(3, True)
+                       End Sub),
+            RecallStep(Function() C.Printed("connected from"), Sub() OnMonitor(3, Function(Monitor) Monitor.ResendDanceToolStripMenuItem)))
+        Assert.True(C.Printed("< R:" & Resent & ":Junior Ballroom:1:Waltz:6:1:2:3:4:5:6"))
+        AssertRecallSheetHoldsTheMarks(Resent)
     End Sub
 
     <Fact>
