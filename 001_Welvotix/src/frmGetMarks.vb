@@ -126,8 +126,7 @@ Public Class frmGetMarks
                 Select Case Fields(0)
                     Case "R"
                         ' An answer holding numbers of another heat is one for a heat already taken
-                        Dim ThisHeat As Boolean = Fields.Skip(3).All(Function(Number) GetCompEntryHeat(Me, CompNumber, CInt(Val(Number))) = PadHeat)
-                        If Fields.Length > 2 AndAlso Val(Fields(2)) = PadDance AndAlso ThisHeat AndAlso Answered.Add(Row) Then
+                        If Fields.Length > 2 AndAlso Val(Fields(2)) = PadDance AndAlso Fields.Skip(3).All(Function(Number) InPadHeat(CInt(Val(Number)))) AndAlso Answered.Add(Row) Then
                             grdMarks(PadDance, Row).Value = (grdMarks(PadDance, Row).Value & " " & String.Join(" ", Fields.Skip(3))).Trim
                             Dim Response As String = "A:" & CompNumber
                             AdjDataToSend.AddOrUpdate(Adj, Response, Function(key, value) Response)
@@ -155,10 +154,10 @@ Public Class frmGetMarks
                 SetJudgeBusy(Me, AdjNumbers(Asked - 1), False)
                 SetMonitorCell(AdjNumbers(Asked - 1), 8, Color.LightGreen)
             End If
-            If FromEasypadReSendDance.TryRemove(CompNumber, Asked) AndAlso PadRows.Contains(Array.IndexOf(AdjNumbers, Asked)) Then
-                Dim Row As Integer = Array.IndexOf(AdjNumbers, Asked)
-                If Answered.Remove(Row) Then grdMarks(PadDance, Row).Value = String.Join(" ", CStr(grdMarks(PadDance, Row).Value & "").Split(" "c).Where(Function(Number) GetCompEntryHeat(Me, CompNumber, CInt(Val(Number))) <> PadHeat))
-                SendHeat(Row)
+            Dim Resent As Integer = If(FromEasypadReSendDance.TryRemove(CompNumber, Asked), Array.IndexOf(AdjNumbers, Asked), -1)
+            If PadRows.Contains(Resent) Then
+                If Answered.Remove(Resent) Then grdMarks(PadDance, Resent).Value = String.Join(" ", CStr(grdMarks(PadDance, Resent).Value & "").Split(" "c).Where(Function(Number) Not InPadHeat(CInt(Val(Number)))))
+                SendHeat(Resent)
             End If
 
             ' The next heat or dance waits for every answer, and for the acknowledgements to go
@@ -180,7 +179,7 @@ Public Class frmGetMarks
             PadLine = "R:" & CompNumber & ":" & GetCompName(Me, CompNumber) & ":" & PadDance & ":" & DanceName & ":" & Recalling
             MonitorComms.lblDance.Text = (DanceName & " heat " & PadHeat).Trim
             For Each Number As Integer In NumbersInRound(CompNumber)
-                If GetCompEntryHeat(Me, CompNumber, Number) = PadHeat Then PadLine &= ":" & Number
+                If InPadHeat(Number) Then PadLine &= ":" & Number
             Next
             Answered.Clear()
             For Each Row As Integer In PadRows
@@ -190,6 +189,10 @@ Public Class frmGetMarks
             LogError(Me, MethodName.Name, ex, True)
         End Try
     End Sub
+
+    Private Function InPadHeat(ByVal Number As Integer) As Boolean
+        Return GetCompEntryHeat(Me, CompNumber, Number) = PadHeat
+    End Function
 
     ''' <summary>The heat on the pads now to one row's pad, the judge busy and its monitor cells reset.</summary>
     Private Sub SendHeat(ByVal Row As Integer)
