@@ -176,6 +176,7 @@ Partial Module DatastoreRoutines
                         .Dances(1, EntriesCount + W).DanceResult = NoOfFinalistsAndWithdrawn
                         .Dances(1, EntriesCount + W).Number = WithdrawnCouples(W - 1)
                         .Summary(EntriesCount + W).Total = NoOfFinalistsAndWithdrawn
+                        .Summary(EntriesCount + W).Number = WithdrawnCouples(W - 1)
                         For A As Integer = 1 To NoOfAdj
                             .Dances(1, EntriesCount + W).Marks(A) = NoOfFinalistsAndWithdrawn
                         Next A
