@@ -228,19 +228,22 @@ Module FinalRoutines
 
             NumberOfJudges = 0
 
-            ' Sums, over every dance, the judges who gave summary row 1 a mark above zero. The
+            ' Sums, over every dance, the judges who gave any summary row a mark above zero. The
             ' total is passed to TenDanceRule10 as PossibleMarks.
             For Counter = 1 To NoOfDances
 
-                CoupleNumber = 1
-
                 For JudgeCounter = 1 To DanceJudgesCount(Counter)
 
-                    If GetTenDanceFinalSummarySheetDanceMark(Formname, ParentNumber, CoupleNumber, Counter, JudgeCounter) > 0 Then
+                    For CoupleNumber = 1 To TotalFinalistsFound
 
-                        NumberOfJudges += 1
+                        If GetTenDanceFinalSummarySheetDanceMark(Formname, ParentNumber, CoupleNumber, Counter, JudgeCounter) > 0 Then
 
-                    End If
+                            NumberOfJudges += 1
+                            Exit For
+
+                        End If
+
+                    Next
 
                 Next
 
