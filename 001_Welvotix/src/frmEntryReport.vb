@@ -63,6 +63,7 @@ Public Class frmEntryReport
             End If
             btnPrint.Enabled = True
         Catch ex As Exception
+            btnPrint.Enabled = True
             Call LogError(Me, MethodBase.Name, ex, True)
         End Try
     End Sub
@@ -70,6 +71,10 @@ Public Class frmEntryReport
     Private Sub PrintReport_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintReport.PrintPage
         Dim MethodBase As System.Reflection.MethodBase = (New System.Diagnostics.StackFrame).GetMethod
         Dim dicCompGroup As System.Collections.Concurrent.ConcurrentDictionary(Of Integer, CompClass)
+        ' Static, so it keeps its value between PrintPage calls and gives the index into
+        ' EntryNumber of the page being drawn. It is reset to 0 after the last page, so the
+        ' next print or preview starts again at the first entrant.
+        Static Position As Integer = 0
         Try
 
             ' Page settings are in hundredths of an inch and 0.254 turns them into millimetres.
@@ -93,11 +98,6 @@ Public Class frmEntryReport
             Dim Xpos As Single = 0.0
             Dim Ypos As Single = 0.0
 
-            ' Static, so it keeps its value between PrintPage calls and gives the index into
-            ' EntryNumber of the page being drawn. It is reset to 0 after the last page, so the
-            ' next print or preview starts again at the first entrant.
-            Static Position As Integer = 0
-
             ' Must be set before any MeasureString or DrawString call, so that measured sizes and
             ' positions are in the same millimetres as the margins above.
             e.Graphics.PageUnit = GraphicsUnit.Millimeter
@@ -109,7 +109,9 @@ Public Class frmEntryReport
             ' FindLargestFont returns.
             Dim EventFont As System.Drawing.Font = New System.Drawing.Font("Arial", 1)
             Dim largestFontSizeevent As Integer = FindLargestFont(Me, LineText, EventFont, 22, 4, TextWidth, CInt(lmarginCert), e)
+            Dim EventBaseFont As System.Drawing.Font = EventFont
             EventFont = New Drawing.Font(EventFont.FontFamily, largestFontSizeevent, EventFont.Style)
+            EventBaseFont.Dispose()
             Dim ButtonWidth As Single = TextWidth - topMargin
             r = e.Graphics.MeasureString(LineText, EventFont)
             ' Centres the line within ButtonWidth. A wider string than ButtonWidth gives a
@@ -123,7 +125,9 @@ Public Class frmEntryReport
             LineText = EntryNumber.Item(Position) & " " & GetUniqueName(Me, EntryNumber.Item(Position))
             Dim NameFont As System.Drawing.Font = New System.Drawing.Font("Arial", 1)
             Dim largestFontSizeName As Integer = FindLargestFont(Me, LineText, NameFont, 18, 4, TextWidth, CInt(lmarginCert), e)
+            Dim NameBaseFont As System.Drawing.Font = NameFont
             NameFont = New Drawing.Font(NameFont.FontFamily, largestFontSizeName, NameFont.Style)
+            NameBaseFont.Dispose()
             ButtonWidth = TextWidth - topMargin
             r = e.Graphics.MeasureString(LineText, NameFont)
             Xpos = (ButtonWidth - r.Width) / 2
@@ -159,6 +163,13 @@ Public Class frmEntryReport
                 End If
             Next
 
+            FontIndLarge.Dispose()
+            FontCompLarge.Dispose()
+            FontClubLarge.Dispose()
+            FontBrush.Dispose()
+            EventFont.Dispose()
+            NameFont.Dispose()
+
             Position += 1 'Keep a track of where on the certificates were upto'
 
             ' Each call draws one entrant. With 3 entrants, HasMorePages is True after Position
@@ -169,6 +180,7 @@ Public Class frmEntryReport
             Else : e.HasMorePages = True
             End If
         Catch ex As Exception
+            Position = 0
             Call LogError(Me, MethodBase.Name, ex, True)
         End Try
     End Sub
