@@ -9,6 +9,8 @@ Public Class frmExportResults
     ''' </summary>
     Public Property ExportFile As String
 
+    Private ExportFailed As Boolean = False
+
     Private Sub frmExportResults_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Label1.Text = "Export only those competitions having ANY of the following words in their titles. Separate words with semi-colons (;). Leave blank to export all competitions."
     End Sub
@@ -57,8 +59,8 @@ Public Class frmExportResults
                                 'Get the final summary sheet
                                 If Not Comp.Value.MixedStyle Then
                                     Finalists = GetFinalSheetSummaryFinalistsOrdered(Me, Comp.Key)
-                                    ' If the count differs, no lookups are made, so every row gets
-                                    ' entry 0 and position 0.
+                                    ' If the count differs, no lookups are made and no finalist
+                                    ' rows are written.
                                     If (Not IsNothing(Finalists)) AndAlso UBound(Finalists) = Dancers Then
                                         For Dancer = 1 To Dancers
                                             FinalEntries(Dancer) = GetFinalSheetSummaryEntryNumber(Me, Comp.Key, Finalists(Dancer))
@@ -74,7 +76,7 @@ Public Class frmExportResults
                                         Next
                                     End If
                                 End If
-                                If Not IsNothing(Finalists) Then
+                                If (Not IsNothing(Finalists)) AndAlso UBound(Finalists) = Dancers Then
                                     For Dancer = 1 To Dancers
                                         ' Values must stay in the header's column order.
                                         WriteLine(FHandle, Comp.Key, CName, If(DatastoreRoutines.GetCompParent(Me, Comp.Key) > 0, "yes", "no"), If(DatastoreRoutines.GetCompMixedStyle(Me, Comp.Key), "yes", "no"), Round, FinalEntries(Dancer), GetCoupleNames(Me, FinalEntries(Dancer), Comp.Key), GetCompEntryRound(Me, Comp.Key, FinalEntries(Dancer)), FinalPositions(Dancer))
@@ -110,9 +112,10 @@ Public Class frmExportResults
             Next
 
         Catch ex As Exception
-            ' The export stops at the first exception, which is logged and not passed to the
-            ' caller.
+            ' The export stops at the first exception, which is logged and recorded in
+            ' ExportFailed.
             LogError(Me, currentMethod.Name, ex, True)
+            ExportFailed = True
         Finally
             FileClose(FHandle)
         End Try
@@ -128,14 +131,14 @@ Public Class frmExportResults
         Try
             Dim Filter() As String = Nothing
             If txtFilter.TextLength > 0 Then
-                ' All spaces are removed, so "Latin; Ballroom" gives "Latin" and "Ballroom", but
-                ' "Open Latin" becomes "OpenLatin". A trailing semicolon leaves an empty word,
-                ' which every title contains.
-                txtFilter.Text = txtFilter.Text.Replace(" ", "")
-                Filter = txtFilter.Text.Split(";")
+                ' Each word is trimmed, so "Latin; Ballroom" gives "Latin" and "Ballroom", and
+                ' "Open Latin" stays "Open Latin". Empty words are dropped.
+                txtFilter.Text = txtFilter.Text.Trim
+                Filter = txtFilter.Text.Split(";"c).Select(Function(w) w.Trim).Where(Function(w) w.Length > 0).ToArray()
             End If
+            ExportFailed = False
             WriteExportFile(ExportFile, Filter, False)
-            MsgBox("Export complete", MsgBoxStyle.Information, "Finished")
+            If Not ExportFailed Then MsgBox("Export complete", MsgBoxStyle.Information, "Finished")
         Catch ex As Exception
             LogError(Me, currentMethod.Name, ex, True)
         End Try
