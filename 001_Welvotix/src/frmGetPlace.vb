@@ -994,6 +994,7 @@ Public Class frmGetPlace
                 '       and reset Monitor screen
                 For i As Int32 = 1 To NoOfAdjudicators
                     GotJudgeMark(i) = JudgeMarkType.Empty
+                    IncompleteMarks(i) = String.Empty
                     SetMonitorCell(AdjNumbers(i), 6, Color.White)
                     SetMonitorCell(AdjNumbers(i), 7, Color.White)
                     SetMonitorCell(AdjNumbers(i), 8, Color.White)
@@ -1171,8 +1172,11 @@ Public Class frmGetPlace
                     SetMonitorCell(Adj, 8, Color.White)
                     AdjDataToSend.AddOrUpdate(Adj, DataString, Function(key, value) DataString)
                     FromEasypadReSendDance.TryRemove(CompNumber, Adj)
-                    ClearPlacings(Adj, CompDance)
-                    GotJudgeMark(Adj) = JudgeMarkType.Empty
+                    Dim Pos As Int32 = Array.IndexOf(AdjNumbers, Adj, 1)
+                    If Pos > 0 Then
+                        ClearPlacings(Pos, CompDance)
+                        GotJudgeMark(Pos) = JudgeMarkType.Empty
+                    End If
                 End If
 
                 '       Have they used the pad to vibrate it?
@@ -1334,8 +1338,8 @@ Public Class frmGetPlace
                             JudgesMarkedCount += 1
                         Else
                             '                   Resend final if reqd
-                            DataString = IncompleteMarks(Idx)
-                            AdjDataToSend.AddOrUpdate(AdjNumbers(Idx), DataString, Function(key, value) DataString)
+                            Dim Resend As String = If(IncompleteMarks(Idx) = String.Empty, DataString, IncompleteMarks(Idx))
+                            AdjDataToSend.AddOrUpdate(AdjNumbers(Idx), Resend, Function(key, value) Resend)
                             DatastoreRoutines.SetJudgeBusy(Me, AdjNumbers(Idx), True)
                             SetMonitorCell(AdjNumbers(Idx), 6, Color.LightGreen)
                         End If
