@@ -64,7 +64,7 @@ Public Class frmImportEvent
             excelapp = New Excel.Application
             Dim workbook As Workbook = Nothing
             Dim myWorksheet As Worksheet = Nothing
-            Dim xlUsedRange As Excel.Range
+            Dim xlUsedRange As Excel.Range = Nothing
             Dim ExcelArray(,) As Object
 
             Try
@@ -95,7 +95,7 @@ Public Class frmImportEvent
                         ExcelArray = CType(xlUsedRange.Value2, Object(,))
                     End If
 
-                    If ExcelArray IsNot Nothing Then
+                    If ExcelArray IsNot Nothing AndAlso ExcelArray(1, 1) IsNot Nothing Then
                         ' The first cells decide the sheet's kind. A single letter in A1 means
                         ' adjudicators and a number in A1 means names. Otherwise B1 decides: empty
                         ' or absent means single-dance competitions, dance letters mean
@@ -206,6 +206,10 @@ Public Class frmImportEvent
                             SetNumbersAreUnique(True)
                         End If
                     End If
+                    ReleaseObject(Me, xlUsedRange)
+                    xlUsedRange = Nothing
+                    ReleaseObject(Me, myWorksheet)
+                    myWorksheet = Nothing
                 Next myWorksheet
                 MsgBox("Event import is complete", MsgBoxStyle.Information, "Finished")
 
@@ -216,6 +220,7 @@ Public Class frmImportEvent
                     ' excelapp is assigned before this Try starts, so it is always set when this
                     ' Finally runs.
                     excelapp.Quit()
+                    ReleaseObject(Me, xlUsedRange)
                     ReleaseObject(Me, myWorksheet)
                     ReleaseObject(Me, workbook)
                     ReleaseObject(Me, excelapp)
@@ -520,7 +525,7 @@ Public Class frmImportEvent
                         Else
                             rtbErrors.Text &= "Number " & CStr(Number) & " name is invalid" & vbCrLf
                         End If
-                        If UBound(ExcelArray, 2) > 2 Then
+                        If UBound(ExcelArray, 2) > 2 AndAlso datatype.Equals(GetType(String)) AndAlso Number > 0 AndAlso Number <= Subs.HighestNumber Then
                             If ExcelArray(i, 3) IsNot Nothing Then
                                 Dim entries = CStr(ExcelArray(i, 3))
                                 Dim tempEntries() As String = entries.Split(","c)
