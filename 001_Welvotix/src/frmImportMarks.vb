@@ -106,20 +106,22 @@ Public Class frmImportMarks
         Dim st As New StackFrame()
         Dim sf As System.Reflection.MethodBase = st.GetMethod()
 
+        Dim SR As StreamReader = Nothing
+
         Try
+            ' Must be disabled before anything else, because a failure below or DoEvents in the
+            ' loop would otherwise let the timer fire this handler again.
+            Timer1.Enabled = False ' just run once
+
             Dim CurrentDance As Integer = 0
             Dim CurrentJudge As Integer = 0
             Dim EntriesHeard As Integer = 0
-            Dim SR As StreamReader = New StreamReader(ImportFile)
+            SR = New StreamReader(ImportFile)
             Dim BadIO As Boolean = False
             Dim DanceRead As Boolean = False
             Dim AdjRead As Boolean = False
             Dim ValidAdjLetters As String = AdjLetters
             Dim Round As Integer = DatastoreRoutines.GetCompRound(Me, CompNumber)
-
-            ' Must be disabled before the loop, because DoEvents below would otherwise let the
-            ' timer fire this handler again.
-            Timer1.Enabled = False ' just run once
 
             Me.Cursor = Cursors.WaitCursor
             rtbLog.Cursor = Cursors.WaitCursor
@@ -144,7 +146,7 @@ Public Class frmImportMarks
                             ' when the next heading or the end of file is reached.
                             BadIO = True
 
-                            Dim EntryNumber As Integer = CInt(Val(IO))
+                            Dim EntryNumber As Integer = CInt(Math.Min(Math.Max(Val(IO), CDbl(Integer.MinValue)), CDbl(Integer.MaxValue)))
                             If EntryNumber > 0 And EntryNumber <= Subs.HighestNumber Then
                                 If DatastoreRoutines.EntryExistsInComp(Me, CompNumber, EntryNumber) Then
                                     Dim Rd As Integer = DatastoreRoutines.GetCompEntryRound(Me, CompNumber, EntryNumber)
@@ -234,7 +236,11 @@ Public Class frmImportMarks
 
                             Else
                                 'Error
-                                rtbErrors.Text &= "Invalid data, dance " & Subs.DecodeDance(Me, 1, Mid(DatastoreRoutines.GetCompDances(Me, CompNumber), CurrentDance, 1), CompNumber, False) & ", Adjudicator " & DatastoreRoutines.GetJudgeLetter(Me, CurrentJudge) & ": " & IO & vbNewLine
+                                If CurrentDance > 0 Then
+                                    rtbErrors.Text &= "Invalid data, dance " & Subs.DecodeDance(Me, 1, Mid(DatastoreRoutines.GetCompDances(Me, CompNumber), CurrentDance, 1), CompNumber, False) & ", Adjudicator " & DatastoreRoutines.GetJudgeLetter(Me, CurrentJudge) & ": " & IO & vbNewLine
+                                Else
+                                    rtbErrors.Text &= "Invalid data: " & IO & vbNewLine
+                                End If
                             End If
 
                         End If
@@ -272,6 +278,7 @@ Public Class frmImportMarks
             End If
 
         Catch ex As Exception
+            If SR IsNot Nothing Then SR.Close()
             Subs.LogError(Me, sf.Name, ex, True)
         End Try
     End Sub
