@@ -57,7 +57,7 @@ Public Class frmImportPlaces
         Try
             Dim Pos As Integer
             Pos = 0
-            If Adj.Length = 1 Then
+            If Adj.Length = 1 AndAlso Adj <> " " Then
                 Pos = InStr(ValidAdjLetters, Adj)
                 If Pos > 0 Then
                     Mid(ValidAdjLetters, Pos, 1) = " "
@@ -84,14 +84,18 @@ Public Class frmImportPlaces
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         Dim sf As New StackFrame()
         Dim mb As System.Reflection.MethodBase = sf.GetMethod()
+        Dim sr As StreamReader = Nothing
         Try
             Dim state, IsANumber, ErrorWrittenThisDance, ErrorWrittenThisJudge As Boolean
-            Dim Dance, Adj, State2, EntryNumber As Integer, sr As StreamReader, Line, tmpAdjLetters As String
+            Dim Dance, Adj, State2, EntryNumber As Integer, Line, tmpAdjLetters As String
             Dim LineCount, ThisLine As Integer
             Dance = 0
             Adj = 0
             State2 = 0
             EntryNumber = 0
+
+            ' The timer runs the import once, after Load has shown the form.
+            Timer1.Enabled = False
 
             sr = New StreamReader(ImportFile)
 
@@ -99,9 +103,6 @@ Public Class frmImportPlaces
             ErrorWrittenThisJudge = False
             ErrorWrittenThisDance = False
             tmpAdjLetters = AdjLetters
-
-            ' The timer runs the import once, after Load has shown the form.
-            Timer1.Enabled = False
 
             Cursor = Cursors.WaitCursor
             rtbLog.Cursor = Cursors.WaitCursor
@@ -160,6 +161,7 @@ Public Class frmImportPlaces
                             End If
                             ErrorWrittenThisDance = False
                             Dance = ValidDance(Line)
+                            Adj = 0
                             ' Each new dance makes every adjudicator letter available again.
                             tmpAdjLetters = AdjLetters
                             rtbLog.Text = rtbLog.Text & vbCrLf & Line & vbCrLf
@@ -174,6 +176,8 @@ Public Class frmImportPlaces
                                 Adj = v
                                 rtbLog.Text = rtbLog.Text & Line & ", "
                                 State2 = 0
+                            ElseIf Dance = 0 Then
+                                rtbErrors.Text = rtbErrors.Text & "Invalid data: " & Line & vbCrLf
                             Else
                                 rtbErrors.Text = rtbErrors.Text & "Invalid data, dance " & DecodeDance(Me, 1, Mid(GetCompDances(Me, CompNumber), Dance, 1), CompNumber, False) & ", Adjudicator " & GetJudgeLetter(Me, Adj) & ": " & Line & vbCrLf
                             End If
@@ -205,6 +209,8 @@ Public Class frmImportPlaces
             End If
         Catch ex As Exception
             LogError(Me, mb.Name, ex, True)
+        Finally
+            If sr IsNot Nothing Then sr.Close()
         End Try
     End Sub
 
