@@ -136,7 +136,7 @@ Friend Class frmInputRound
 
                     ' Takes the first N judges in index order who are not NVC. j advances past NVC
                     ' judges, but only judges that are kept are counted in x.
-                    While x < Val(txtNoOfAdj.Text)
+                    While x < Val(txtNoOfAdj.Text) AndAlso j <= MaxNoOfAdj
                         GetJudgeNVC(Me, j, NVC)
                         If Not NVC Then
                             Me.txtLetters.Text = Me.txtLetters.Text & GetJudgeLetter(Me, j)
