@@ -225,13 +225,13 @@ Partial Friend Class frmMain
             dlgFileOpenOpen.CheckFileExists = True
             dlgFileOpenOpen.CheckPathExists = True
             If dlgFileOpenOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                EventFileName = dlgFileOpenOpen.FileName
                 ' ToUpper makes the extension check case-insensitive, so ".ecx" and ".ECX" both
                 ' pass.
-                If Path.GetExtension(EventFileName).ToUpper <> ".ECX" Then
+                If Path.GetExtension(dlgFileOpenOpen.FileName).ToUpper <> ".ECX" Then
                     MsgBox("That file is not an event file (*.ecx)", MsgBoxStyle.Critical, "Invalid file")
                     Exit Sub
                 End If
+                EventFileName = dlgFileOpenOpen.FileName
                 ' This runs before ClearEvent, so txtEventName still holds the name of the event
                 ' being closed, and that event's recalls folder is the one removed from the
                 ' server.
