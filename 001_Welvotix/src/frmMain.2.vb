@@ -254,6 +254,7 @@ Partial Friend Class frmMain
                 ' A failed read still refreshes the grid and title, so whatever was loaded is
                 ' shown.
                 If ReadEventFile(EventFileName) = False Then
+                    Me.Cursor = Cursors.Default
                     MsgBox("Could not read the file correctly. Check the competitions for errors.", MsgBoxStyle.Critical, "WelvotixDotNet")
                 End If
                 UpdateDataGridViewFromComps()
