@@ -24,6 +24,7 @@ Partial Friend Class frmMain
         Dim intNumberOfFinalists As Integer        'Number of finalists
         Dim intTotalUB As Integer                  'Array index
         Dim strUSB As String                       'Holds USB drive name
+        Dim strTempFile As String                  'Holds file written before it replaces the event file
 
         ' A StackFrame built with no arguments describes the current method; its name is used only
         ' in error logs.
@@ -33,7 +34,8 @@ Partial Friend Class frmMain
 
         ' The writer is created outside the Try. An unwritable path therefore throws straight to
         ' the caller rather than being logged here.
-        writer = New System.Xml.XmlTextWriter(FileName, System.Text.Encoding.UTF8)
+        strTempFile = FileName & ".tmp"
+        writer = New System.Xml.XmlTextWriter(strTempFile, System.Text.Encoding.UTF8)
         Try
             With writer
                 ' True writes standalone="yes" in the XML declaration.
@@ -334,14 +336,16 @@ Partial Friend Class frmMain
                 .WriteEndDocument()
             End With
         Catch ex As Exception
-            ' The error is logged and not rethrown, so the USB copy below still runs. Whatever was
-            ' written before the failure is what gets copied.
-            Subs.LogError(Me, CurrentMethod.Name, ex, True)
+            ' The error is logged and rethrown for SaveEvent to show, so the existing event file
+            ' and the USB copy below are left untouched.
+            Subs.LogError(Me, CurrentMethod.Name, ex)
+            Throw
         Finally
             ' Close flushes and releases the file, and it runs even after a logged error. The USB
             ' copy below needs it done first, or it would read an incomplete or locked file.
             writer.Close()
         End Try
+        My.Computer.FileSystem.MoveFile(strTempFile, FileName, True)
 
         ' The copy has its own Try, so a USB failure is logged separately and leaves the saved
         ' file in place.
@@ -409,7 +413,7 @@ Partial Friend Class frmMain
             End If
 
             ' If WriteEventFile throws, for example when the file cannot be opened, the outer
-            ' Catch is reached. The cursor reset and title change are then skipped.
+            ' Catch is reached. The title change is then skipped.
             Cursor = Cursors.WaitCursor              'In case it hangs!
             WriteEventFile(Subs.EventFileName)            'Write event data to file
             Cursor = Cursors.Default
@@ -417,6 +421,7 @@ Partial Friend Class frmMain
             ' WriteEventFile is not carried back to it.
             Text = Subs.ProgName & ", " & Subs.EventFileName                  'Change form title
         Catch ex As Exception
+            Cursor = Cursors.Default
             Subs.LogError(Me, CurrentMethod.Name, ex, True)
         End Try
 
