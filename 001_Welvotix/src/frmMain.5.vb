@@ -126,7 +126,7 @@ Partial Friend Class frmMain
                     Dim CompNumbersAffected As New List(Of Integer)
                     CompNumbersAffected.Add(CompNumber)
                     ' This is read before the dialog so a change to the mixed-style setting can be
-                    ' detected afterwards. When it changes, children are created and sent to the
+                    ' detected afterwards. When it is switched on, children are created and sent to the
                     ' host along with the competition itself.
                     Dim WasMixedStyle As Boolean = GetCompMixedStyle(Me, CompNumber)
 
@@ -135,17 +135,19 @@ Partial Friend Class frmMain
                     ' Disposing the default instance means the next use starts with a fresh form.
                     frmCompInfo.Dispose()
 
-                    If GetCompMixedStyle(Me, CompNumber) <> WasMixedStyle Then
+                    If GetCompMixedStyle(Me, CompNumber) And Not WasMixedStyle Then
                         Dim Children As List(Of Integer) = CreateChildren(CompNumber)
                         For Each Child As Integer In Children
                             CompNumbersAffected.Add(Child)
                         Next
                     End If
                     UpdateDataGridViewFromComps()
-                    ' This reselects by index, so it relies on the rebuilt and sorted grid still
-                    ' having the competition at RowIndex.
-                    dgv.Rows(RowIndex).Selected = True
-                    dgv.CurrentCell = dgv(1, RowIndex)
+                    ' This reselects by index when the rebuilt and sorted grid still has a row at
+                    ' RowIndex.
+                    If RowIndex < dgv.RowCount Then
+                        dgv.Rows(RowIndex).Selected = True
+                        dgv.CurrentCell = dgv(1, RowIndex)
+                    End If
 
                     ' send details to host if connected
                     If GetHostConnectedCount(Me) > 0 Then
@@ -192,6 +194,7 @@ Partial Friend Class frmMain
 
 
                 FromIndex = dgv.HitTest(e.X, e.Y).RowIndex
+                DragRow = -1
 
                 If FromIndex > -1 Then
                     DragRow = FromIndex
