@@ -42,9 +42,17 @@ Partial Friend Class frmMain
                             Next drive
 
                         Case DBT_DEVICEREMOVECOMPLETE 'Device removed
-                            ' Any removal clears the flag, without checking which device left or
-                            ' whether another removable drive is still ready.
-                            If GetUSBMemoryIsPresent() Then
+                            ' A removal clears the flag only when no removable drive is still ready.
+                            Dim remainingDriveName As String = ""
+                            For Each remainingDrive As DriveInfo In DriveInfo.GetDrives
+                                If remainingDrive.IsReady = True And remainingDrive.DriveType = DriveType.Removable Then
+                                    remainingDriveName = remainingDrive.Name
+                                End If
+                            Next remainingDrive
+
+                            If GetUSBMemoryIsPresent() AndAlso remainingDriveName.Length > 0 Then
+                                SetUSBMemoryIsPresent(True, remainingDriveName)
+                            ElseIf GetUSBMemoryIsPresent() Then
                                 SetUSBMemoryIsPresent(False, "")
                                 MsgBox("A USB memory stick has been removed and data backups will no longer be written to it", MsgBoxStyle.Information, "USB memory stick removed")
                             End If
