@@ -119,6 +119,7 @@ Public Class frmResultsReport
             btnPrint.Enabled = True
 
         Catch err As Exception
+            btnPrint.Enabled = True
             Call LogError(Me, sf.Name, err, True)
         End Try
 
@@ -169,7 +170,9 @@ Public Class frmResultsReport
             ' Only the family and style of the returned font are kept; the size comes from
             ' FindLargestFont.
             Dim newFontSize As Integer = FindLargestFont(Me, Text, NewFont, 22, 4, CertificateWidth, CInt(lMargin), e)
-            NewFont = New Font(NewFont.FontFamily, newFontSize, NewFont.Style)
+            Dim sizingFont As Font = NewFont
+            NewFont = New Font(sizingFont.FontFamily, newFontSize, sizingFont.Style)
+            sizingFont.Dispose()
             ' The line is centred in the page width less the right hard margin. For example, (210
             ' - 4 - 100) / 2 gives x = 53 mm.
             x = (CertificateWidth - rMargin - e.Graphics.MeasureString(Text, NewFont).Width) / 2
@@ -197,14 +200,18 @@ Public Class frmResultsReport
             If chkNumber.Checked Then Text = CurrentEntry & " "
             Text &= GetUniqueName(Me, CurrentEntry)
 
+            NewFont.Dispose()
             NewFont = New Font("Arial", 1)
             newFontSize = FindLargestFont(Me, Text, NewFont, 18, 4, CertificateWidth, CInt(lMargin), e)
-            NewFont = New Font(NewFont.FontFamily, newFontSize, NewFont.Style)
+            sizingFont = NewFont
+            NewFont = New Font(sizingFont.FontFamily, newFontSize, sizingFont.Style)
+            sizingFont.Dispose()
             x = (CertificateWidth - rMargin - e.Graphics.MeasureString(Text, NewFont).Width) / 2
             e.Graphics.DrawString(Text, NewFont, brush, x, y)
             ' y is not advanced here. Each competition line first adds the height of the line
             ' above it, so lineheight always carries the height of the last line drawn.
             lineheight = e.Graphics.MeasureString(Text, NewFont).Height + 5
+            NewFont.Dispose()
 
             'Get report data
             Dim comps As ConcurrentDictionary(Of Integer, CompClass) = GetAllComps(Me)
@@ -309,34 +316,41 @@ Public Class frmResultsReport
                     End If
                 Next
 
-                Dim lines As New List(Of String)
+                If adjList.Count > 0 Then
+                    Dim lines As New List(Of String)
 
-                Dim lastLine As String = "Adjudicators: " & adjList(0)
+                    Dim lastLine As String = "Adjudicators: " & adjList(0)
 
-                For k = 1 To adjList.Count - 1
-                    ' Names are added to the current line while it stays narrower than the page
-                    ' width less twice the left margin; otherwise a new line is started.
-                    If (e.Graphics.MeasureString(lastLine & ", " & adjList(k), testfont).Width) < (CertificateWidth - (lMargin * 2)) Then
-                        lastLine &= ", " & adjList(k)
-                    Else
-                        lines.Add(lastLine)
-                        lastLine = adjList(k)
-                    End If
-                Next
-                lines.Add(lastLine)
-                Dim textHeight As Single = e.Graphics.MeasureString(adjList(0), testfont).Height + 3
+                    For k = 1 To adjList.Count - 1
+                        ' Names are added to the current line while it stays narrower than the page
+                        ' width less twice the left margin; otherwise a new line is started.
+                        If (e.Graphics.MeasureString(lastLine & ", " & adjList(k), testfont).Width) < (CertificateWidth - (lMargin * 2)) Then
+                            lastLine &= ", " & adjList(k)
+                        Else
+                            lines.Add(lastLine)
+                            lastLine = adjList(k)
+                        End If
+                    Next
+                    lines.Add(lastLine)
+                    Dim textHeight As Single = e.Graphics.MeasureString(adjList(0), testfont).Height + 3
 
-                ' The adjudicator block is aligned to the bottom, ending tMargin above the page
-                ' bottom. For example, 297 - 20 - 3 lines × 6 mm puts the first line at y = 259.
-                y = (e.PageBounds.Height * 0.254F) - tMargin
-                y -= (textHeight * lines.Count)
+                    ' The adjudicator block is aligned to the bottom, ending tMargin above the page
+                    ' bottom. For example, 297 - 20 - 3 lines × 6 mm puts the first line at y = 259.
+                    y = (e.PageBounds.Height * 0.254F) - tMargin
+                    y -= (textHeight * lines.Count)
 
-                For k = 0 To lines.Count - 1
-                    x = (CertificateWidth - rMargin - e.Graphics.MeasureString(lines(k), testfont).Width) / 2
-                    e.Graphics.DrawString(lines(k), testfont, brush, x, y)
-                    y += textHeight
-                Next
+                    For k = 0 To lines.Count - 1
+                        x = (CertificateWidth - rMargin - e.Graphics.MeasureString(lines(k), testfont).Width) / 2
+                        e.Graphics.DrawString(lines(k), testfont, brush, x, y)
+                        y += textHeight
+                    Next
+                End If
             End If
+
+            testfont.Dispose()
+            textfont.Dispose()
+            titlefont.Dispose()
+            brush.Dispose()
 
             'Increment the report number
             ReportIndex += 1
