@@ -40,6 +40,7 @@ Public Class frmMain
             Dim selectInterface As New Programs.NetworkInterfaceSelector
             selectInterface.Initialize(_scanner)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
@@ -109,13 +110,14 @@ Public Class frmMain
                 Next
 
                 'Clear out entries older than 10 seconds
-                For Each r As DataGridViewRow In dgvNetworks.Rows
+                For i As Int32 = dgvNetworks.Rows.Count - 1 To 0 Step -1
+                    Dim r As DataGridViewRow = dgvNetworks.Rows(i)
                     ' The hidden Timestamp column is refreshed only for networks in the latest
                     ' scan, so rows not seen for over 10 seconds drop out here.
                     If (Now.Subtract(r.Cells("Timestamp").Value)).TotalSeconds > 10 Then
                         dgvNetworks.Rows.Remove(r)
                     End If
-                Next
+                Next i
                 'Sort
                 If ColumnToSortBy > -1 Then
                     If SortAscending Then
@@ -219,12 +221,17 @@ Public Class frmMain
                 g.DrawLine(LeftChannelPen, p2, New Point(CalculateX2, BOX_MARGIN_TOP + numPoints))
                 If Selected Then
                     Dim SSID As String = r.Cells("SSID").Value
-                    Dim str As SizeF = g.MeasureString(SSID, FontSmall)
+                    Dim str As SizeF = g.MeasureString(SSID, FontLarge)
                     g.DrawString(SSID, FontLarge, Brushes.Yellow, ChannelX(ch) - (str.Width / 2), y - str.Height - 1)
                 End If
 
             Next
 
+            NormalPen.Dispose()
+            HighlightedPen.Dispose()
+            BoxPen.Dispose()
+            FontSmall.Dispose()
+            FontLarge.Dispose()
             g.Dispose()
         Catch ex As Exception
 
