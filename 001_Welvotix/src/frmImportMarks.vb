@@ -73,7 +73,7 @@ Public Class frmImportMarks
 
         Try
             Dim i As Integer = 0
-            If Adj.Length = 1 Then
+            If Adj.Length = 1 AndAlso Adj <> " " Then
                 i = InStr(ValidAdjLetters, Adj)
                 If i > 0 Then
                     ' Blanking rather than removing keeps the other letters at their positions,
@@ -209,6 +209,7 @@ Public Class frmImportMarks
                             DanceRead = False
 
                             CurrentDance = ValidDance(IO)
+                            CurrentJudge = 0
                             ' Each dance starts with the full set of judge letters.
                             ValidAdjLetters = AdjLetters
 
