@@ -1143,7 +1143,7 @@ Public Class frmTimetable
 
     ''' <summary>
     ''' This runs once per page. The Static counters hold the page number and next row between calls
-    ''' and reset only after the last row.
+    ''' and reset after the last row, or after an error, so the next print starts again at page 1.
     ''' </summary>
     Private Sub PrintTimetable_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintTimetable.PrintPage
 
@@ -1250,7 +1250,14 @@ Public Class frmTimetable
 
                 End If
             End While
+
+            fHeader.Dispose()
+            fTitle.Dispose()
+            sb.Dispose()
+            p.Dispose()
         Catch ex As Exception
+            intLoop = 1
+            intRow = 0
             LogError(Me, thisMethod.Name, ex, True)
         End Try
     End Sub
