@@ -117,14 +117,17 @@ Public Class ResultsTests
         Dim Comp As Integer = FinishedFinal("Adult Waltz", {7, 3, 5})
         Dim Unfinished As Integer = NewComp("Adult Tango", 4)
         Dim Csv As String = Path.Combine(Welvotix.Subs.ResultsFolder, Main.txtEventName.Text & ".csv")
-        Using New FormDriver(Sub(Open)
-                                 If TypeOf Open Is Welvotix.frmExportResults Then
-                                     CType(Open, Welvotix.frmExportResults).btnExport.PerformClick()
-                                 ElseIf Open.GetType.Name = "DialogForm" Then
-                                     ' Mono's save dialog, holding the file name the job proposes.
-                                     AllControls(Open).OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
-                                 End If
-                             End Sub)
+        Dim Filter As String = ""
+        Dim Export As Action(Of Form) = Sub(Open)
+                                            If TypeOf Open Is Welvotix.frmExportResults Then
+                                                CType(Open, Welvotix.frmExportResults).txtFilter.Text = Filter
+                                                CType(Open, Welvotix.frmExportResults).btnExport.PerformClick()
+                                            ElseIf Open.GetType.Name = "DialogForm" Then
+                                                ' Mono's save dialog, holding the file name the job proposes.
+                                                AllControls(Open).OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                                            End If
+                                        End Sub
+        Using New FormDriver(Export)
             Main.ExportResultsToolStripMenuItem.PerformClick()
         End Using
         Assert.Contains("Finished: Export complete", TestSetup.Messages)
@@ -135,6 +138,15 @@ Public Class ResultsTests
                       $"{Comp},""Adult Waltz"",""no"",""no"",1,3,""Pat Three"",1,2",
                       $"{Comp},""Adult Waltz"",""no"",""no"",1,5,""Pat Five"",1,3"}, Lines.Skip(1))
         Assert.DoesNotContain(Lines, Function(l) l.StartsWith(Unfinished & ","))
+
+        ' A filter word may hold a space, and a trailing semicolon adds no word that every title holds.
+        Dim Latin As Integer = FinishedFinal("Open Latin", {5, 3})
+        Filter = "open latin; "
+        File.Delete(Csv)
+        Using New FormDriver(Export)
+            Main.ExportResultsToolStripMenuItem.PerformClick()
+        End Using
+        Assert.Equal({Latin, Latin}, File.ReadAllLines(Csv).Skip(1).Select(Function(l) CInt(l.Split(","c)(0))))
     End Sub
 
     <Fact>
