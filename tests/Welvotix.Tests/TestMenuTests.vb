@@ -56,6 +56,36 @@ Public Class TestMenuTests
     End Sub
 
     <Fact>
+    Public Sub NumbersAfterADanceHeadingWaitForItsAdjudicatorLetter()
+        Dim Main As frmMain = MainWithTestMenu()
+        Main.ImportBallroomEventToolStripMenuItem.PerformClick()
+        Dim Judges As String = String.Join(" ", "ABCDE".Select(Function(Letter) GetJudgeIndexNumber(Nothing, Letter)))
+        SetCompJudgesNumbers(Nothing, 1, Judges)
+        SetCompJudgesNumbers(Nothing, 30, Judges)
+        CreateNewRecallSheet(Nothing, 1, 5, GetCompEntriesCount(Nothing, 1))
+        CreateNewFinalSheet(Nothing, 30, 5)
+        Dim Marks As String = Path.GetTempFileName()
+
+        ' Recall marks: 103 comes before any adjudicator of the Samba, so it is not Adjudicator E's.
+        File.WriteAllLines(Marks, {"Cha Cha Cha", "E", "101", "Samba", "103"})
+        Using Import As New frmImportMarks With {.ImportFile = Marks, .AdjLetters = "ABCDE", .CompNumber = 1, .WaitForUser = False}
+            Import.ShowDialog()
+        End Using
+        Dim Marked As Boolean
+        Assert.True(GetRecallSheetMarkByNumber(Nothing, 1, 101, 1, 5, Marked) AndAlso Marked)
+        Assert.True(GetRecallSheetMarkByNumber(Nothing, 1, 103, 2, 5, Marked))
+        Assert.False(Marked)
+
+        ' Final placings: the Quickstep's placing comes before any adjudicator, so it is not A's.
+        File.WriteAllLines(Marks, {"Waltz", "A", "1", "Quickstep", "2"})
+        Using Import As New frmImportPlaces With {.ImportFile = Marks, .AdjLetters = "ABCDE", .CompNumber = 30, .WaitForUser = False}
+            Import.ShowDialog()
+        End Using
+        Assert.Equal(1, GetFinalSheetDancesMark(Nothing, 30, 1, 1, 1))
+        Assert.Equal(0, GetFinalSheetDancesMark(Nothing, 30, 2, 2, 1))
+    End Sub
+
+    <Fact>
     Public Sub TestBeforeTheTestEventAsksForIt()
         Dim Main As frmMain = MainWithTestMenu()
 
