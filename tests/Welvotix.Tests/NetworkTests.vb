@@ -108,6 +108,41 @@ Public Class NetworkTests
         Assert.True(GetJudgePingCount(Nothing, 1) > 0)
     End Sub
 
+    <Fact>
+    Public Sub APadReSentItsDanceOrResumedAfterAPauseIsSentTheDanceAgainAndKeepsTheOthersMarks()
+        ShowMainWindow()
+        Dim CompNumber As Integer = MakeFinal()
+        ' Judges 2 and 3 sit at positions 1 and 2 of the panel.
+        SetCompJudgesNumbers(Nothing, CompNumber, "2 3")
+        SetCompJudgesCount(Nothing, CompNumber, 2)
+        Assert.True(CreateNewFinalSheet(Nothing, CompNumber, 2))
+        Dim MarksFile As String = Path.GetTempFileName()
+        File.WriteAllText(MarksFile, "56 34 12" & vbLf)
+        Dim Typed As Device = StartDevice("pad", "127.0.0.3"), FromFile As Device = StartDevice("pad", "127.0.0.4", MarksFile)
+        File.Delete(MarksFile)
+        SetJudgeIPaddress(Nothing, 2, Typed.Address)
+        SetJudgeIPaddress(Nothing, 3, FromFile.Address)
+        Assert.True(WaitFor(Function() AnyJudgeIsConnected(Nothing, "2") And AnyJudgeIsConnected(Nothing, "3")), "pads not connected")
+
+        Dim Place As New Welvotix.frmGetPlace With {.CompNumber = CompNumber, .NoOfAdjudicators = 2, .UsingEasyPad = True}
+        Place.Show()
+        Assert.True(WaitFor(Function() FromFile.Printed("< A:" & CompNumber)), "judge 3's marks were not taken")
+        OnMonitor(1, Function(Monitor) Monitor.ResendDanceToolStripMenuItem)
+        Assert.True(WaitFor(Function() Typed.Count("< F:" & CompNumber) = 2), "judge 2 was not re-sent the dance")
+        Assert.Equal(3, GetFinalSheetDancesMark(Nothing, CompNumber, 1, 1, 2))
+        Place.btnPause.PerformClick()
+        Assert.True(WaitFor(Function() Typed.Printed("< P:" & CompNumber)))
+        Place.btnPause.PerformClick()
+        Assert.True(WaitFor(Function() Typed.Count("< F:" & CompNumber) = 3), "judge 2 was not sent the dance on resume")
+        Typed.Proc.StandardInput.WriteLine("12 34 56")
+        Assert.True(WaitFor(Function() Place.IsDisposed), "the dance was not finished")
+
+        For Each Entry In {12, 34, 56}.Select(Function(Number, Index) New With {Number, .Row = Index + 1})
+            Assert.Equal(Entry.Row, GetFinalSheetDancesMark(Nothing, CompNumber, Entry.Row, 1, 1))
+            Assert.Equal(4 - Entry.Row, GetFinalSheetDancesMark(Nothing, CompNumber, Entry.Row, 1, 2))
+        Next
+    End Sub
+
     ''' <summary>Line n of judge i's marks: the numbers recalled in dance n. 1 has 6 marks, 2 and 4-6 have 5, 3 has 4.</summary>
     Private Shared ReadOnly RecallMarks()() As String = {New String() {"1 2 3 4 5 7", "1 2 3 4 6 8"}, New String() {"1 2 3 5 6 9", "1 2 4 5 6 10"}, New String() {"1 2 4 5 6 11", "1 3 4 5 6 12"}}
     Private ReadOnly Pads As New Dictionary(Of Integer, Device)
