@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-' Finals: opening one, placing it by the skating rules, undo and redo, grade points (issue 8)
+' Finals: opening one, placing it by the skating rules, undo and redo, grade points
 Partial Friend Class frmMain
 
     Private Sub btnFinal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFinal.Click

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 
-' The Test menu (issue 16): the test event and one round of each of its nine test competitions.
+' The Test menu: the test event and one round of each of its nine test competitions.
 ' Nothing shows the menu: it stays hidden.
 Partial Friend Class frmMain
 
