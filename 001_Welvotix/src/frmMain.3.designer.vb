@@ -166,7 +166,7 @@ Partial Class frmMain
         Me.txtEventName.MaxLength = 0
         Me.txtEventName.Name = "txtEventName"
         Me.txtEventName.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.txtEventName.Size = New System.Drawing.Size(808, TEST6_COMP_NUMBER)
+        Me.txtEventName.Size = New System.Drawing.Size(808, 30)
         Me.txtEventName.TabIndex = 6
         Me.txtEventName.Text = "Untitled Event"
         Me.txtEventName.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
@@ -263,7 +263,7 @@ Partial Class frmMain
         Me.OpenEvent.ImageKey = "Open"
         Me.OpenEvent.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.OpenEvent.Name = "OpenEvent"
-        Me.OpenEvent.Size = New System.Drawing.Size(24, TEST5_COMP_NUMBER)
+        Me.OpenEvent.Size = New System.Drawing.Size(24, 22)
         Me.OpenEvent.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.OpenEvent.ToolTipText = "Open Event"
         '
@@ -273,7 +273,7 @@ Partial Class frmMain
         Me.SaveEventButton.ImageKey = "Save"
         Me.SaveEventButton.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.SaveEventButton.Name = "SaveEventButton"
-        Me.SaveEventButton.Size = New System.Drawing.Size(24, TEST5_COMP_NUMBER)
+        Me.SaveEventButton.Size = New System.Drawing.Size(24, 22)
         Me.SaveEventButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.SaveEventButton.ToolTipText = "Save Event"
         '
@@ -283,7 +283,7 @@ Partial Class frmMain
         Me.WelvotixHelp.ImageKey = "Help"
         Me.WelvotixHelp.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.WelvotixHelp.Name = "WelvotixHelp"
-        Me.WelvotixHelp.Size = New System.Drawing.Size(24, TEST5_COMP_NUMBER)
+        Me.WelvotixHelp.Size = New System.Drawing.Size(24, 22)
         Me.WelvotixHelp.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.WelvotixHelp.ToolTipText = "Help"
         '
@@ -303,7 +303,7 @@ Partial Class frmMain
         '
         Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NewEventToolStripMenuItem, Me.mnuOpen, Me.mnuSave, Me.mnuSaveAs, Me.separator1, Me.mnuDelEvent, Me.separator2, Me.ImportEventToolStripMenuItem, Me.ExportEventToolStripMenuItem, Me.ToolStripSeparator1, Me.mnuExit})
         Me.mnuFile.Name = "mnuFile"
-        Me.mnuFile.Size = New System.Drawing.Size(TEST9_COMP_NUMBER, 24)
+        Me.mnuFile.Size = New System.Drawing.Size(44, 24)
         Me.mnuFile.Text = "&File"
         '
         'NewEventToolStripMenuItem
@@ -709,7 +709,7 @@ Partial Class frmMain
         Me.TabControl1.DrawMode = System.Windows.Forms.TabDrawMode.OwnerDrawFixed
         Me.TabControl1.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TabControl1.HotTrack = True
-        Me.TabControl1.ItemSize = New System.Drawing.Size(0, TEST6_COMP_NUMBER)
+        Me.TabControl1.ItemSize = New System.Drawing.Size(0, 30)
         Me.TabControl1.Location = New System.Drawing.Point(10, 0)
         Me.TabControl1.Name = "TabControl1"
         Me.TabControl1.SelectedIndex = 0
@@ -750,7 +750,7 @@ Partial Class frmMain
         Me.pbGlobe.ContextMenuStrip = Me.cmsSynchroniseES
         Me.pbGlobe.Location = New System.Drawing.Point(434, 8)
         Me.pbGlobe.Name = "pbGlobe"
-        Me.pbGlobe.Size = New System.Drawing.Size(TEST6_COMP_NUMBER, TEST7_COMP_NUMBER)
+        Me.pbGlobe.Size = New System.Drawing.Size(30, 31)
         Me.pbGlobe.TabIndex = 32
         Me.pbGlobe.TabStop = False
         Me.pbGlobe.Visible = False
@@ -823,7 +823,7 @@ Partial Class frmMain
         Me.lstOther.Name = "lstOther"
         Me.lstOther.SelectionMode = System.Windows.Forms.SelectionMode.None
         Me.lstOther.Size = New System.Drawing.Size(148, 247)
-        Me.lstOther.TabIndex = TEST5_COMP_NUMBER
+        Me.lstOther.TabIndex = 22
         '
         'pbScreen4
         '
@@ -831,8 +831,8 @@ Partial Class frmMain
         Me.pbScreen4.ContextMenuStrip = Me.cmsSynchroniseES
         Me.pbScreen4.Location = New System.Drawing.Point(156, 12)
         Me.pbScreen4.Name = "pbScreen4"
-        Me.pbScreen4.Size = New System.Drawing.Size(TEST6_COMP_NUMBER, TEST7_COMP_NUMBER)
-        Me.pbScreen4.TabIndex = TEST7_COMP_NUMBER
+        Me.pbScreen4.Size = New System.Drawing.Size(30, 31)
+        Me.pbScreen4.TabIndex = 31
         Me.pbScreen4.TabStop = False
         Me.pbScreen4.Visible = False
         '
@@ -842,8 +842,8 @@ Partial Class frmMain
         Me.pbScreen3.ContextMenuStrip = Me.cmsSynchroniseES
         Me.pbScreen3.Location = New System.Drawing.Point(110, 12)
         Me.pbScreen3.Name = "pbScreen3"
-        Me.pbScreen3.Size = New System.Drawing.Size(TEST6_COMP_NUMBER, TEST7_COMP_NUMBER)
-        Me.pbScreen3.TabIndex = TEST6_COMP_NUMBER
+        Me.pbScreen3.Size = New System.Drawing.Size(30, 31)
+        Me.pbScreen3.TabIndex = 30
         Me.pbScreen3.TabStop = False
         Me.pbScreen3.Visible = False
         '
@@ -853,7 +853,7 @@ Partial Class frmMain
         Me.pbScreen1.ContextMenuStrip = Me.cmsSynchroniseES
         Me.pbScreen1.Location = New System.Drawing.Point(18, 12)
         Me.pbScreen1.Name = "pbScreen1"
-        Me.pbScreen1.Size = New System.Drawing.Size(TEST6_COMP_NUMBER, TEST7_COMP_NUMBER)
+        Me.pbScreen1.Size = New System.Drawing.Size(30, 31)
         Me.pbScreen1.TabIndex = 28
         Me.pbScreen1.TabStop = False
         Me.pbScreen1.Visible = False
@@ -864,7 +864,7 @@ Partial Class frmMain
         Me.pbScreen2.ContextMenuStrip = Me.cmsSynchroniseES
         Me.pbScreen2.Location = New System.Drawing.Point(64, 12)
         Me.pbScreen2.Name = "pbScreen2"
-        Me.pbScreen2.Size = New System.Drawing.Size(TEST6_COMP_NUMBER, TEST7_COMP_NUMBER)
+        Me.pbScreen2.Size = New System.Drawing.Size(30, 31)
         Me.pbScreen2.TabIndex = 29
         Me.pbScreen2.TabStop = False
         Me.pbScreen2.Visible = False
@@ -874,7 +874,7 @@ Partial Class frmMain
         Me.pbHost4.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Me.pbHost4.Location = New System.Drawing.Point(156, 49)
         Me.pbHost4.Name = "pbHost4"
-        Me.pbHost4.Size = New System.Drawing.Size(TEST6_COMP_NUMBER, TEST7_COMP_NUMBER)
+        Me.pbHost4.Size = New System.Drawing.Size(30, 31)
         Me.pbHost4.TabIndex = 27
         Me.pbHost4.TabStop = False
         Me.pbHost4.Visible = False
@@ -884,7 +884,7 @@ Partial Class frmMain
         Me.pbHost3.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Me.pbHost3.Location = New System.Drawing.Point(110, 49)
         Me.pbHost3.Name = "pbHost3"
-        Me.pbHost3.Size = New System.Drawing.Size(TEST6_COMP_NUMBER, TEST7_COMP_NUMBER)
+        Me.pbHost3.Size = New System.Drawing.Size(30, 31)
         Me.pbHost3.TabIndex = 26
         Me.pbHost3.TabStop = False
         Me.pbHost3.Visible = False
@@ -894,7 +894,7 @@ Partial Class frmMain
         Me.pbHost1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Me.pbHost1.Location = New System.Drawing.Point(18, 49)
         Me.pbHost1.Name = "pbHost1"
-        Me.pbHost1.Size = New System.Drawing.Size(TEST6_COMP_NUMBER, TEST7_COMP_NUMBER)
+        Me.pbHost1.Size = New System.Drawing.Size(30, 31)
         Me.pbHost1.TabIndex = 24
         Me.pbHost1.TabStop = False
         Me.pbHost1.Visible = False
@@ -917,7 +917,7 @@ Partial Class frmMain
         Me.pbHost2.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Me.pbHost2.Location = New System.Drawing.Point(64, 49)
         Me.pbHost2.Name = "pbHost2"
-        Me.pbHost2.Size = New System.Drawing.Size(TEST6_COMP_NUMBER, TEST7_COMP_NUMBER)
+        Me.pbHost2.Size = New System.Drawing.Size(30, 31)
         Me.pbHost2.TabIndex = 25
         Me.pbHost2.TabStop = False
         Me.pbHost2.Visible = False
