@@ -29,7 +29,7 @@ Partial Friend Class frmMain
                 ' arrived, so a stick that is already present is reported again and each ready
                 ' removable drive shows its own message box. When several are ready, the last one
                 ' found is the one passed to SetUSBMemoryIsPresent.
-                Case &H219 '537 'WM_DEVICECHANGE 
+                Case WM_DEVICECHANGE
                     Select Case m.WParam.ToInt32
                         Case DBT_DEVICEARRIVAL 'Device inserted
                             Dim drives As DriveInfo() = DriveInfo.GetDrives
