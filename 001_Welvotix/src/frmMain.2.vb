@@ -30,7 +30,7 @@ Partial Friend Class frmMain
                         If intCurrentRowIndex > -1 Then
                             ' Cell 0 of the selected row holds the competition number. Option
                             ' Strict Off converts it implicitly.
-                            Dim intCompNumber As Integer = dgvDisplayed.Rows(intCurrentRowIndex).Cells(0).Value
+                            Dim intCompNumber As Integer = dgvDisplayed.Rows(intCurrentRowIndex).Cells(COMP_NUMBER).Value
                             'Must lookup by event,year,comp
                             frmNames.CompNumber = intCompNumber
                             frmNames.ShowDialog()

@@ -122,7 +122,7 @@ Partial Friend Class frmMain
                 Dim dgv As DataGridView
                 dgv = GetDisplayedDataGridView()
                 If Not dgv Is Nothing Then
-                    Dim CompNumber As Integer = Val(dgv.Rows(RowIndex).Cells(0).Value)
+                    Dim CompNumber As Integer = Val(dgv.Rows(RowIndex).Cells(COMP_NUMBER).Value)
                     Dim CompNumbersAffected As New List(Of Integer)
                     CompNumbersAffected.Add(CompNumber)
                     ' This is read before the dialog so a change to the mixed-style setting can be
@@ -146,7 +146,7 @@ Partial Friend Class frmMain
                     ' RowIndex.
                     If RowIndex < dgv.RowCount Then
                         dgv.Rows(RowIndex).Selected = True
-                        dgv.CurrentCell = dgv(1, RowIndex)
+                        dgv.CurrentCell = dgv(ROW_NUMBER, RowIndex)
                     End If
 
                     ' send details to host if connected
@@ -203,7 +203,7 @@ Partial Friend Class frmMain
                     If IsNothing(DragLabel) Then
                         DragLabel = New Label
                         DragLabel.AutoSize = True
-                        DragLabel.Text = dgv.Rows(FromIndex).Cells(2).Value.ToString
+                        DragLabel.Text = dgv.Rows(FromIndex).Cells(COMP_NAME).Value.ToString
                         DragLabel.Parent = dgv
                         DragLabel.Location = e.Location
                         DragLabel.Visible = False
@@ -309,7 +309,7 @@ Partial Friend Class frmMain
                         Dim danceidx As Integer
 
                         Dances = dgv.Rows(OtherRow).Cells(3).Value.ToString
-                        CompNumb = Val(dgv.Rows(OtherRow).Cells(0).Value)
+                        CompNumb = Val(dgv.Rows(OtherRow).Cells(COMP_NUMBER).Value)
 
                         ' Each character of the dance string is one dance code, decoded with its
                         ' 1-based position.
@@ -494,7 +494,7 @@ Partial Friend Class frmMain
                         ' The new competition is expected to sort last on its tab after
                         ' renumbering.
                         dgv.Rows(dgv.Rows.Count - 1).Selected = True
-                        dgv.CurrentCell = dgv(1, dgv.Rows.Count - 1)
+                        dgv.CurrentCell = dgv(ROW_NUMBER, dgv.Rows.Count - 1)
 
                         ' send details to host if connected
                         If GetHostConnectedCount(Me) > 0 Then
@@ -618,11 +618,11 @@ Partial Friend Class frmMain
 
                     Dim Rowidx As Integer
                     For Rowidx = 0 To dgv.Rows.Count - 1
-                        CompNumber = Val(dgv.Rows(Rowidx).Cells(0).Value)
+                        CompNumber = Val(dgv.Rows(Rowidx).Cells(COMP_NUMBER).Value)
                         ' TabRow is 1-based and written back to the competition, so later rebuilds
                         ' sort into the order shown here.
                         SetCompTabRow(Me, CompNumber, Rowidx + 1)
-                        dgv.Rows(Rowidx).Cells(1).Value = Rowidx + 1
+                        dgv.Rows(Rowidx).Cells(ROW_NUMBER).Value = Rowidx + 1
                     Next
 
                 Catch ex As Exception
@@ -654,7 +654,7 @@ Partial Friend Class frmMain
                     If dgv.SelectedRows.Count > 0 Then
                         Dim RowIndex As Integer = dgv.SelectedRows(0).Index
                         If RowIndex > -1 Then
-                            SelectedCompNumber = Val(dgv.Rows(RowIndex).Cells(0).Value)
+                            SelectedCompNumber = Val(dgv.Rows(RowIndex).Cells(COMP_NUMBER).Value)
                         End If
                     End If
 
@@ -685,18 +685,18 @@ Partial Friend Class frmMain
 
                     For RowNumber = 0 To dgv.Rows.Count - 1
                         ' Set compinwork flag
-                        If GetCompInWork(Me, dgv.Rows(RowNumber).Cells(0).Value) Then
+                        If GetCompInWork(Me, dgv.Rows(RowNumber).Cells(COMP_NUMBER).Value) Then
                             ShowCompInWork(dgv, RowNumber)
                         End If
                     Next
 
                     ' Column 1 holds TabRow, so rows appear in their saved order whatever order
                     ' the dictionary yields.
-                    dgv.Sort(dgv.Columns(1), ComponentModel.ListSortDirection.Ascending)
+                    dgv.Sort(dgv.Columns(ROW_NUMBER), ComponentModel.ListSortDirection.Ascending)
                     dgv.ClearSelection()
                     If SelectedCompNumber > -1 Then
                         For FindRow As Integer = dgv.RowCount - 1 To 0 Step -1
-                            If Val(dgv.Rows(FindRow).Cells(0).Value) = SelectedCompNumber Then
+                            If Val(dgv.Rows(FindRow).Cells(COMP_NUMBER).Value) = SelectedCompNumber Then
                                 dgv.Rows(FindRow).Selected = True
                                 Exit For
                             End If
