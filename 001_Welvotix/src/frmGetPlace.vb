@@ -125,7 +125,7 @@ Public Class frmGetPlace
                             Dim sp() As String = AdjDataReceived(Adj).Split(CChar(":"))
                             ' Leftover data for this competition is discarded. Data for another
                             ' competition is kept.
-                            If Val(sp(1)) = CompNumber Then
+                            If Val(sp(COMP_NUMBER)) = CompNumber Then
                                 '               Remove Data received
                                 Dim Dat As String = ""
                                 AdjDataReceived.TryRemove(Adj, Dat)
@@ -1056,14 +1056,14 @@ Public Class frmGetPlace
                             '                           not ack so do something
                             Dim sp() As String = AdjDataReceived(AdjNumbers(Adjudicator)).Split(CChar(":"))
                             '   Check that it is data relevant to this competition.
-                            If Val(sp(1)) = CompNumber Then
-                                Dim Criterion As String = sp(0)
+                            If Val(sp(COMP_NUMBER)) = CompNumber Then
+                                Dim Criterion As String = sp(COMMAND)
                                 Select Case Criterion
                                     ' "S" shares this branch, so it is acknowledged and counted
                                     ' like "F". Only "F" writes marks.
                                     Case "F", "S"
-                                        Dim Dance As Int32 = Val(sp(2))
-                                        If sp(0) = "F" Then
+                                        Dim Dance As Int32 = Val(sp(DANCE_NUMBER))
+                                        If sp(COMMAND) = "F" Then
                                             '           enter the marks for each entry into the final sheet
                                             For i As Int32 = 3 To UBound(sp) Step 2
                                                 '       get entry number
@@ -1125,10 +1125,10 @@ Public Class frmGetPlace
                 For Each Index As Int32 In NVCIndexes
                     If AdjDataReceived.ContainsKey(Index) Then
                         Dim parts() As String = AdjDataReceived(Index).Split(CChar(":"))
-                        If Val(parts(1)) = CompNumber Then
+                        If Val(parts(COMP_NUMBER)) = CompNumber Then
                             ' NVCs only acknowledge. Column 8 goes grey because no marks are
                             ' expected from them.
-                            If parts(0) = "A" Then
+                            If parts(COMMAND) = "A" Then
                                 SetMonitorCell(Index, 7, Color.LightGreen)
                                 SetMonitorCell(Index, 8, Color.LightGray)
                                 Dim Dat As String = ""
