@@ -1,6 +1,6 @@
 Imports System.Collections.Concurrent
 Imports MySql.Data.MySqlClient
-Imports welvoTix.Subs
+Imports Welvotix.Subs
 Imports System.Threading
 Imports System.IO.Ports
 Imports System.Reflection
