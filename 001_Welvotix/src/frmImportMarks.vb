@@ -146,7 +146,7 @@ Public Class frmImportMarks
                             ' when the next heading or the end of file is reached.
                             BadIO = True
 
-                            Dim EntryNumber As Integer = CInt(Math.Min(Math.Max(Val(IO), CDbl(Integer.MinValue)), CDbl(Integer.MaxValue)))
+                            Dim EntryNumber As Integer = CInt(Math.Min(Math.Max(Val(IO), Integer.MinValue), Integer.MaxValue))
                             If EntryNumber > 0 And EntryNumber <= Subs.HighestNumber Then
                                 If DatastoreRoutines.EntryExistsInComp(Me, CompNumber, EntryNumber) Then
                                     Dim Rd As Integer = DatastoreRoutines.GetCompEntryRound(Me, CompNumber, EntryNumber)

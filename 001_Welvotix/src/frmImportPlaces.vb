@@ -125,7 +125,7 @@ Public Class frmImportPlaces
                             ' in entry order. With 6 finalists, the 7th number goes back to entry
                             ' 1.
                             If EntryNumber > GetFinalSheetNumberOfFinalists(Me, CompNumber) Then EntryNumber = 1
-                            ThisLine = CInt(Math.Min(Math.Max(Val(Line), CDbl(Integer.MinValue)), CDbl(Integer.MaxValue)))
+                            ThisLine = CInt(Math.Min(Math.Max(Val(Line), Integer.MinValue), Integer.MaxValue))
                             ' A placing outside 1 to the finalist count is only logged, but it
                             ' still uses up its entry slot, so later lines keep their alignment.
                             If ThisLine > 0 And ThisLine <= GetFinalSheetNumberOfFinalists(Me, CompNumber) Then
