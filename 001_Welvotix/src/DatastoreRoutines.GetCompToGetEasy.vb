@@ -523,10 +523,10 @@ Partial Module DatastoreRoutines
         Dim MethodInfo As MethodBase = (New StackFrame()).GetMethod()
         Try
             Dim EasyScoreOptions As Integer = 0
-            Dim EpO As Integer = Val(GetSetting("WelvotixDotNet", "Options", "PadOptions", "0"))
+            Dim PadOptions As Integer = Val(GetSetting("WelvotixDotNet", "Options", "PadOptions", "0"))
             ' Only bit 0 of the stored value is kept, so any other stored bits are dropped.
             ' Example: stored 3 gives 1, and 1 Or 2 gives 3 only when the judge has NVC on.
-            EasyScoreOptions = EpO And 1
+            EasyScoreOptions = PadOptions And 1
             If AdjIndex > -1 Then
                 ' Starts False, so bit 1 stays clear unless GetJudgeNVC writes back to this
                 ' variable.

@@ -63,16 +63,16 @@ Partial Module DatastoreRoutines
 
                 ' The string is trimmed at the ends and then split on single spaces, so two spaces
                 ' in a row give an empty token. That token, like any non-numeric one, fails the
-                ' conversion to an index in Judge(Bob(Index)), and the whole call returns -1.
-                Dim Bob() As String = CompJudges.Trim.Split(CChar(" "))
+                ' conversion to an index in Judge(Judges(Index)), and the whole call returns -1.
+                Dim Judges() As String = CompJudges.Trim.Split(CChar(" "))
 
                 Dim Count As Integer = 0
-                For Index = 0 To UBound(Bob)
+                For Index = 0 To UBound(Judges)
 
                     ' Each token is a judge index, not a letter. For "1 3 5" with judges 1 and 5
                     ' connected, the result is 2. An index beyond UBound(Judge) throws and also
                     ' ends in -1.
-                    If Judge(Bob(Index)).Connected Then Count += 1
+                    If Judge(Judges(Index)).Connected Then Count += 1
 
                 Next
 

@@ -910,7 +910,7 @@ Module FinalRoutines
             Dim PageCount As Integer = 0
             Dim Placing As Integer = 0
             Dim NumberOfFinalists As Integer = 0
-            Dim LaserCount, EntryNumber As Integer
+            Dim JudgeCount, EntryNumber As Integer
             Dim GradePoint As Boolean
             Dim CoupleName As String
             Dim Round As Integer
@@ -922,8 +922,8 @@ Module FinalRoutines
             Dim NVCArray() As String
             Dim JudgesCounter, NVCCounter As Integer
 
-            ' One letter per judge, so LaserCount is the number of judges.
-            LaserCount = AdjLetters.Length
+            ' One letter per judge, so JudgeCount is the number of judges.
+            JudgeCount = AdjLetters.Length
 
             ' Use the standard PDF creator dll.
 
@@ -937,7 +937,7 @@ Module FinalRoutines
 
             ' Each judge column is 4 mm wide, starting at 30 mm. Above 30 judges the page turns
             ' landscape, since 31 judges need 30 + 32 × 4 = 158 mm before the place columns.
-            If LaserCount > 30 Then
+            If JudgeCount > 30 Then
                 PDFPrint.PaperSize = clsPDFCreator.pdfPaperSize.pdfa4Landscape
                 SetUpPDFDimensions(Formname, clsPDFCreator.pdfPaperSize.pdfa4Landscape)
             Else
@@ -1129,7 +1129,7 @@ Module FinalRoutines
                         Call PDFPrint.DrawText(Formname, PDFPrint, 10, BlockVpos, DecodeDance(Formname, DanceCount, Mid(Dances, DanceCount, 1), CompNumber, False), "Fnt1", 11, True)
                         BlockHpos = 30
 
-                        For Position = 1 To LaserCount
+                        For Position = 1 To JudgeCount
 
                             Call PDFPrint.DrawText(Formname, PDFPrint, BlockHpos, BlockVpos, Mid(AdjLetters, Position, 1), "Fnt1", 11, False, clsPDFCreator.pdfTextAlign.pdfAlignRight)
                             BlockHpos += 4
@@ -1139,7 +1139,7 @@ Module FinalRoutines
                         ' Place columns start one judge width past the last judge column. For
                         ' example, 7 judges give 30 + 8 × 4 = 62 mm, and each place column is 5 mm
                         ' wide.
-                        BlockHpos = (30 + ((LaserCount + 1) * 4))
+                        BlockHpos = (30 + ((JudgeCount + 1) * 4))
 
                         For FinalistCount = 1 To NoOfFinalists
 
@@ -1150,7 +1150,7 @@ Module FinalRoutines
 
                         ' The Placing heading follows the place columns. For example, 7 judges and
                         ' 6 finalists give 62 + 11 × 5 = 117 mm.
-                        BlockHpos = (30 + ((LaserCount + 1) * 4) + ((NoOfFinalists + 5) * 5))
+                        BlockHpos = (30 + ((JudgeCount + 1) * 4) + ((NoOfFinalists + 5) * 5))
 
                         Call PDFPrint.DrawText(Formname, PDFPrint, BlockHpos, BlockVpos, "Placing", "Fnt1", 11, True, clsPDFCreator.pdfTextAlign.pdfAlignRight)
 
@@ -1162,7 +1162,7 @@ Module FinalRoutines
                             EntryNumber.ToString, "Fnt1", 11, False, clsPDFCreator.pdfTextAlign.pdfAlignRight)
                             BlockHpos = 30
 
-                            For Position = 1 To LaserCount
+                            For Position = 1 To JudgeCount
 
                                 ' A zero mark prints as a blank.
                                 If GetFinalSheetDancesMark(Formname, CompNumber, CoupleCount, DanceCount, Position) > 0 Then
@@ -1179,7 +1179,7 @@ Module FinalRoutines
 
                             Next
 
-                            BlockHpos = (30 + ((LaserCount + 1) * 4))
+                            BlockHpos = (30 + ((JudgeCount + 1) * 4))
 
                             For Place = 1 To NoOfFinalists
 
@@ -1196,7 +1196,7 @@ Module FinalRoutines
 
                             Next
 
-                            BlockHpos = (20 + ((LaserCount + 1) * 4) + ((NoOfFinalists + 5) * 5))
+                            BlockHpos = (20 + ((JudgeCount + 1) * 4) + ((NoOfFinalists + 5) * 5))
 
                             Call PDFPrint.DrawText(Formname, PDFPrint, BlockHpos, BlockVpos, GetFinalSheetDancesDanceResult(Formname, CompNumber, DanceCount, CoupleCount).ToString, "Fnt1", 11, True, clsPDFCreator.pdfTextAlign.pdfAlignRight)
 

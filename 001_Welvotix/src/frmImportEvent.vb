@@ -152,9 +152,9 @@ Public Class frmImportEvent
                                     ' never fail this check. Only a character outside the list
                                     ' stops the sheet being treated as multi-dance.
                                     For i As Integer = 1 To Dances.Length
-                                        Dim tempCODN As String = Dances.ToUpper
-                                        tempCODN = tempCODN.Replace(" ", "")
-                                        If Not "WFTQVRSCPJO".Contains(Mid(tempCODN, i, 1)) Then ValidDances = False
+                                        Dim DanceCodes As String = Dances.ToUpper
+                                        DanceCodes = DanceCodes.Replace(" ", "")
+                                        If Not "WFTQVRSCPJO".Contains(Mid(DanceCodes, i, 1)) Then ValidDances = False
                                     Next
 
                                     If ValidDances Then
@@ -315,17 +315,17 @@ Public Class frmImportEvent
             For j = 1 To ExcelArray.GetUpperBound(0)
                 If UBound(ExcelArray, 2) >= 2 Then
                     If ExcelArray(j, 1) IsNot Nothing And ExcelArray(j, 2) IsNot Nothing Then
-                        Dim tempCODN As String = ExcelArray(j, 2).ToString.ToUpper
+                        Dim DanceCodes As String = ExcelArray(j, 2).ToString.ToUpper
 
-                        tempCODN = tempCODN.Replace(" ", "")
+                        DanceCodes = DanceCodes.Replace(" ", "")
 
                         Dim tempDances As String = ""
 
-                        For i As Integer = 1 To tempCODN.Length
-                            If "WFTQVRSCPJO".Contains(Mid(tempCODN, i, 1)) Then
-                                tempDances &= Mid(tempCODN, i, 1)
+                        For i As Integer = 1 To DanceCodes.Length
+                            If "WFTQVRSCPJO".Contains(Mid(DanceCodes, i, 1)) Then
+                                tempDances &= Mid(DanceCodes, i, 1)
                             Else
-                                rtbErrors.Text &= ExcelArray(j, 1).ToString & " contains invalid dance " & Mid(tempCODN, i, 1) & vbCrLf
+                                rtbErrors.Text &= ExcelArray(j, 1).ToString & " contains invalid dance " & Mid(DanceCodes, i, 1) & vbCrLf
                             End If
                         Next
                         If GetNumberOfComps(Me, False) < CompsLimit Then
