@@ -22,19 +22,15 @@ Partial Friend Class frmMain
         ' Captured before the Try so the log entry can name this method.
         Dim CurrentMethod As MethodBase = New StackFrame().GetMethod()
         Dim StrBuff As String
-        Dim ArchivedCompNumber As Integer
         Dim DanceNumber As Integer
         Dim DanceNameNumber As Integer
         Dim EntryNumber As Integer
         Dim DanceOrder As Integer
-        Dim CoupleNumber As Integer
         Dim CompNumber As Integer
         Dim AdjNumber As Integer
         Dim Recalled As Boolean
-        Dim NameDeclared As Boolean
         Dim UsingNames As Boolean
         Dim NumbersAreUnique As Boolean
-        Dim TabName As String
         Dim CompName As String
         Dim Judges As String
         Dim JudgesCount As Integer
@@ -55,48 +51,31 @@ Partial Friend Class frmMain
         Dim TenDanceFinalSummarySheetComp As Integer
         Dim TenDanceFinalSummarySheetDanceCount As Integer
         Dim FinalDances As String
-        Dim FinalSheetComp As Integer
-        Dim FinalSheetAdjCount As Integer
-        Dim RecallSheetComp As Integer
         Dim RecallSheetAdjCount As Integer
         Dim RecallSheetDanceCount As Integer
         Dim FinalSheetPlacing As Integer
         Dim AnnouncedPosition As Integer
         Dim XMLDoc As XmlDocument
-        Dim RootNode As XmlNode
         Dim XMLNodeList As XmlNodeList
         Dim XMLListNode As XmlNode
         Dim SubNodeList As XmlNodeList
-        Dim SubListNode As XmlNode
         Dim XMLList As XmlNodeList
-        Dim List As XmlNodeList
         Dim ListNode As XmlNode
-        Dim XMLListItemsNode As XmlNode
         Dim SubList As XmlNodeList
         Dim SubListNode1 As XmlNode
         Dim SubListNode2 As XmlNode
         Dim SubListNode3 As XmlNode
         Dim SubListNode4 As XmlNode
-        Dim SubListIndex As Integer
-        Dim FinalSheetFinalists As XmlNodeList
-        Dim FinalSheetFinalist As XmlNode
         Dim FinalSheetFinalistIndex As Integer
         Dim FinalSheetFinalistNumber As Integer
-        Dim FinalSheetFinalistMarks As XmlNodeList
-        Dim FinalSheetFinalistMark As XmlNode
         Dim FinalSheetDanceResult As Single
         Dim FinalSheetDancesPlacing As XmlNodeList
         Dim FinalSheetDancePlacing As XmlNode
         Dim NewCompClass As CompClass
-        Dim ArchiveComp As Boolean
         Dim DiscoEvent As Boolean
         Dim DanceArray() As Integer
         Dim EntryDetails() As String
         Dim Index As Integer
-        Dim SteelPlate As Boolean
-        Dim Latin As Boolean
-        Dim YearStarted As Integer
-        Dim OtherStyle As Boolean
 
         Try
             XMLDoc = New XmlDocument
