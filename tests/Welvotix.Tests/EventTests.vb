@@ -82,6 +82,15 @@ Public Class EventTests
         Welvotix.Subs.EventFileName = SecondFile
         Main.mnuSave.PerformClick()
         Assert.Equal(File.ReadAllText(FirstFile), File.ReadAllText(SecondFile))
+
+        ' A file that is no event is refused, and the open event keeps its own file for the next save.
+        Dim Notes As String = Path.Combine(Welvotix.Subs.EventsPath, "Spring Gala.txt")
+        File.WriteAllText(Notes, "notes")
+        TestSetup.Answers.Enqueue(DialogResult.No)
+        AnswerFileDialog(Notes)
+        Main.mnuOpen.PerformClick()
+        Assert.Contains("Invalid file: That file is not an event file (*.ecx)", TestSetup.Messages)
+        Assert.Equal(SecondFile, Welvotix.Subs.EventFileName)
     End Sub
 
     <Fact>
