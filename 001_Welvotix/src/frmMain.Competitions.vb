@@ -194,10 +194,10 @@ Partial Friend Class frmMain
 
 
                 FromIndex = dgv.HitTest(e.X, e.Y).RowIndex
-                DragRow = -1
+                ' A press on a header or empty space gives -1, so no earlier row is dragged.
+                DragRow = FromIndex
 
                 If FromIndex > -1 Then
-                    DragRow = FromIndex
 
                     ' Prepare a drag label
                     If IsNothing(DragLabel) Then
