@@ -72,7 +72,8 @@ Module RecallRoutines
 
                 ' The first pass uses full marks as the target. If more couples than Recalling
                 ' have every possible mark they cannot be separated, so all of them go through
-                ' without asking. A surplus at any lower target goes to the operator instead.
+                ' without asking. A surplus at any lower target goes to the operator instead, and
+                ' so does a shortfall once the target is down to 0 marks.
                 If NumberOfRechecksValue = Recalling Or (NumberOfRechecksValue > Recalling And Target = NoInComp * NoOfAdj) Then
 
                     'We have a recall of a given number of couples the first time.So recall them
@@ -81,7 +82,7 @@ Module RecallRoutines
                     Next
 
                     Exit Do
-                ElseIf NumberOfRechecksValue > Recalling Then
+                ElseIf NumberOfRechecksValue > Recalling Or Target <= 0 Then
                     StillGoing = True
                     Exit Do
                 Else

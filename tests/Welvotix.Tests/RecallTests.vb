@@ -60,8 +60,13 @@ Public Class RecallTests
     Public Sub DoRecall_Part1AsksOnATieAndTheLastTargetRecallsTheFewer()
         Dim Comp As Integer = NewCompetition(12)
         MarkSheet(Comp, Round1Marks)
-        Welvotix.RecallRoutines.DoRecall_Part1(Nothing, Comp, "ABC", 6, True)
+        ' More than the sheet holds: all 12, or the 11 with a mark, are offered.
+        Welvotix.RecallRoutines.DoRecall_Part1(Nothing, Comp, "ABC", 13, True)
         Dim Decision As Welvotix.frmRecallDecision = Application.OpenForms.OfType(Of Welvotix.frmRecallDecision).Single
+        Assert.Equal({"12", "11"}, {Decision.BringingBack.Text, Decision.LastRecall.Text})
+        Decision.Close()
+        Welvotix.RecallRoutines.DoRecall_Part1(Nothing, Comp, "ABC", 6, True)
+        Decision = Application.OpenForms.OfType(Of Welvotix.frmRecallDecision).Single
         Assert.Equal("7", Decision.BringingBack.Text)
         Assert.Equal("4", Decision.LastRecall.Text)
         Assert.Equal(7, Decision.Grid1.RowCount)
