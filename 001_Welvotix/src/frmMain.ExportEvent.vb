@@ -194,11 +194,13 @@ Partial Friend Class frmMain
                                 End If
                             Next
                             ' write numbers and names to a new worksheet
-                            objSheet = objWorkbook.Sheets.Add(After:=objWorkbook.Worksheets(objWorkbook.Worksheets.Count))
-                            objSheet.Range("A1:C" & EntryCount).Value = NameAndNumberList
-                            ' This overwrites column B with integer entry numbers after the string
-                            ' block has been written.
-                            objSheet.Range("B1:B" & EntryCount).Value = NumberList
+                            If EntryCount > 0 Then
+                                objSheet = objWorkbook.Sheets.Add(After:=objWorkbook.Worksheets(objWorkbook.Worksheets.Count))
+                                objSheet.Range("A1:C" & EntryCount).Value = NameAndNumberList
+                                ' This overwrites column B with integer entry numbers after the string
+                                ' block has been written.
+                                objSheet.Range("B1:B" & EntryCount).Value = NumberList
+                            End If
                         End If
 
                     End If

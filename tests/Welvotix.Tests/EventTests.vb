@@ -160,6 +160,15 @@ Public Class EventTests
 
         Assert.Equal(Imported, ImportThroughTheMenu(Main, Exported, Disco))
         Assert.Equal("", ImportErrors)
+
+        ' Names kept per competition, and none of them has an entry yet: the export still completes.
+        TestSetup.StartDemo()
+        AddNewCompetition(Main, "Adult Tango", 0, 0, "T")
+        SetUsingNames(True)
+        SetNumbersAreUnique(False)
+        AnswerFileDialog(Exported)
+        Main.ExportEventToolStripMenuItem.PerformClick()
+        Assert.Contains("Finished: Event export is complete", TestSetup.Messages)
     End Sub
 
     <Fact>
