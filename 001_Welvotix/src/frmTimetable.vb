@@ -273,7 +273,7 @@ Public Class frmTimetable
                             Timetable(i).Parent,
                             Timetable(j).Parent,
                             Timetable(i).iHeats,
-                            Timetable(i + 1).iHeats) Then
+                            Timetable(j).iHeats) Then
                             'Move down to directly below clashing item
                             Dim temp As TimetableClass = Timetable(j)
                             ' Inserting at i + 1 shifts the row at j down to j + 1. That is why
@@ -295,14 +295,14 @@ Public Class frmTimetable
                                     Timetable(i).Parent,
                                     Timetable(j).Parent,
                                     Timetable(i).iHeats,
-                                    Timetable(i + 1).iHeats) Then
+                                    Timetable(j).iHeats) Then
                                     If j > 0 Then
                                         If Not CompetitionsConflict(Timetable(i).Number,
                                             Timetable(j - 1).Number,
                                             Timetable(i).Parent,
                                             Timetable(j - 1).Parent,
                                             Timetable(i).iHeats,
-                                            Timetable(i + 1).iHeats) Then
+                                            Timetable(j - 1).iHeats) Then
                                             insertUpTo = j
                                             Exit For
                                         End If

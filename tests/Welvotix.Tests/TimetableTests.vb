@@ -219,6 +219,15 @@ Public Class TimetableTests
                 Assert.NotEqual(Cell(T, Row, "Name"), Cell(T, Row + 1, "Name"))
             Next
             Assert.Equal("09:00", Cell(T, 0, "Time"))
+            ' With Comp 0's first two rounds moved together to the top, Comp 1 parts them: it shares
+            ' a couple with Comp 0, but both first rounds run in heats.
+            Welvotix.DatastoreRoutines.AddEntry(Nothing, CInt(Cell(T, 1, "Number")), "101", "", False)
+            RightClick(T, 2)
+            T.MenuItemMoveToTop.PerformClick()
+            RightClick(T, 1)
+            T.MenuItemMoveToTop.PerformClick()
+            T.btnResolve.PerformClick()
+            Assert.Equal("Comp 1", Cell(T, 1, "Name"))
         Finally
             CloseTimetable(T)
         End Try
