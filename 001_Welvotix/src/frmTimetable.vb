@@ -622,11 +622,13 @@ Public Class frmTimetable
                 ' competition shares its name, and ResolveConflicts later restores round order
                 ' within each competition.
                 If PriorityWording.Length > 0 Then
-                    For i = TabTimetable.Count - 1 To 0 Step -1
+                    Dim moved As Integer = 0
+                    For i = 0 To TabTimetable.Count - 1
                         If TabTimetable(i).Name.ToLower.Contains(PriorityWording) Then
                             Dim swapEntry As TimetableClass = TabTimetable(i)
                             TabTimetable.RemoveAt(i)
-                            TabTimetable.Insert(0, swapEntry)
+                            TabTimetable.Insert(moved, swapEntry)
+                            moved += 1
                         End If
                     Next
                 End If

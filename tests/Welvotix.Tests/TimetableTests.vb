@@ -166,6 +166,15 @@ Public Class TimetableTests
             Assert.Equal("1:20:12 2:12:6 3:6:Final", Rounds(T, "Comp 0"))
             Assert.Equal("1:6:Str Final", Rounds(T, "Comp 3"))
             Assert.Equal(9, T.dgvTimetable.RowCount)
+            ' A priority text puts every row whose name holds it first, even rows next to each other.
+            Dim Cup = Welvotix.DatastoreRoutines.AddNewCompetition(Nothing, "Comp 4 Cup", 0, 0, "CSR")
+            For Entry = 1 To 4
+                Welvotix.DatastoreRoutines.AddEntry(Nothing, Cup, CStr(600 + Entry), "", False)
+            Next
+            Welvotix.DatastoreRoutines.SetTimetablePriorityText(Nothing, "comp 4")
+            T.txtPriority.Text = "comp 4"
+            T.btnUpdate.PerformClick()
+            Assert.Equal("Comp 4 Cup|Comp 4", Cell(T, 0, "Name") & "|" & Cell(T, 1, "Name"))
         Finally
             CloseTimetable(T)
         End Try
