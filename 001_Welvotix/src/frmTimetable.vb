@@ -652,9 +652,12 @@ Public Class frmTimetable
                     Dim addline As TimetableClass = TabTimetable(i)
                     addline.LongTime = RoundTime
                     TabTimetable(i) = addline
-                    ' Entries is compared with MaxInFinal to choose recall or final timing, as in
-                    ' UpdateTimes.
-                    If CInt(Val(addline.Entries)) > MaxInFinal Then
+                    ' As in UpdateTimes, numeric Dances (a break such as General Dancing) are
+                    ' minutes, and otherwise Entries is compared with MaxInFinal to choose recall
+                    ' or final timing.
+                    If IsNumeric(addline.Dances) Then
+                        RoundTime = RoundTime.AddMinutes(Val(addline.Dances))
+                    ElseIf CInt(Val(addline.Entries)) > MaxInFinal Then
                         RoundTime = RoundTime.AddMinutes(MinutesPerDance * addline.Dances.Length * addline.iHeats)
                     Else
                         RoundTime = RoundTime.AddMinutes(MinutesPerFinalDance * addline.Dances.Length * addline.iHeats)

@@ -175,6 +175,18 @@ Public Class TimetableTests
             T.txtPriority.Text = "comp 4"
             T.btnUpdate.PerformClick()
             Assert.Equal("Comp 4 Cup|Comp 4", Cell(T, 0, "Name") & "|" & Cell(T, 1, "Name"))
+            ' Alone on a second tab, a competition's rounds are parted by a General Dancing break,
+            ' which the build times as Update does.
+            TestSetup.MainWindow().AddNewTabPage("Tab 2")
+            Dim Solo = Welvotix.DatastoreRoutines.AddNewCompetition(Nothing, "Comp 5", 1, 0, "WTQ")
+            For Entry = 1 To 12
+                Welvotix.DatastoreRoutines.AddEntry(Nothing, Solo, CStr(700 + Entry), "", False)
+            Next
+            T.CreateTimetable()
+            Assert.Contains("General Dancing", Grid(T)(T.dgvTimetable.RowCount - 3))
+            Dim Built = Grid(T)
+            T.btnUpdate.PerformClick()
+            Assert.Equal(Built, Grid(T))
         Finally
             CloseTimetable(T)
         End Try
