@@ -995,11 +995,12 @@ Public Class frmTimetable
                         If SplitRecallList.Contains(CType(.Entries, Integer)) Then
                             'Is it possible to move forward a recall line and its subsequent line
                             Dim thisRecall As Integer = 0
-                            ' This loop has no Exit For, so thisRecall ends as the Recall of the
-                            ' topmost earlier row of this competition.
+                            ' thisRecall is the Recall of the nearest earlier row of this
+                            ' competition, the round before the deleted one.
                             For i = SelectedRow - 1 To 0 Step -1
                                 If CType(FullTimetable(i).Number, Integer) = DeleteNo Then
                                     thisRecall = CType(FullTimetable(i).Recall, Integer)
+                                    Exit For
                                 End If
                             Next
 

@@ -300,6 +300,15 @@ Public Class TimetableTests
             T.btnUndo.PerformClick()
             Assert.Equal(Before, Grid(T))
             Assert.False(T.btnUndo.Enabled)
+            ' After an extra round of 18, deleting the round of 12 leaves the final the 12 that the
+            ' round just before it recalls.
+            WithForm(Answer("18"), Sub()
+                                       RightClick(T, 0)
+                                       T.InsertExtraRoundBelowToolStripMenuItem.PerformClick()
+                                   End Sub)
+            RightClick(T, Enumerable.Range(0, T.dgvTimetable.RowCount).First(Function(r) Cell(T, r, "Name") = "Comp 0" And Cell(T, r, "Round") = "3"))
+            T.DeleteToolStripMenuItem.PerformClick()
+            Assert.StartsWith("1:20:18 2:18:12 3:12:", Rounds(T, "Comp 0"))
         Finally
             CloseTimetable(T)
         End Try
