@@ -433,10 +433,10 @@ Public Class frmTimetable
                                     Dim MixedRound As Integer = 0
                                     Dim MixedHeats As Integer = 0
                                     For Each ChildComp In AllComps
-                                        ' Contains is a substring test on the whole child Dances
-                                        ' string. "WT" matches but "TW" does not, and an empty
-                                        ' string matches both styles.
-                                        If ChildComp.Value.Parent = ThisCompNumber And BALLROOM_DANCES.Contains(ChildComp.Value.Dances) Then
+                                        ' A child counts when it has dances and every one of them
+                                        ' is ballroom, in any order, so "TW" counts and an empty
+                                        ' string counts for neither style.
+                                        If ChildComp.Value.Parent = ThisCompNumber And ChildComp.Value.Dances.Length > 0 AndAlso ChildComp.Value.Dances.All(Function(d) BALLROOM_DANCES.Contains(d)) Then
                                             If ChildComp.Value.Round > MixedRound Then MixedRound = ChildComp.Value.Round
                                             Dim theseHeats As Integer = GetCompEntriesCountNoByes(Me, ChildComp.Key)
                                             If theseHeats > MixedHeats Then MixedHeats = theseHeats
@@ -462,7 +462,7 @@ Public Class frmTimetable
                                     MixedRound = 0
                                     MixedHeats = 0
                                     For Each ChildComp In AllComps
-                                        If ChildComp.Value.Parent = ThisCompNumber And LATIN_DANCES.Contains(ChildComp.Value.Dances) Then
+                                        If ChildComp.Value.Parent = ThisCompNumber And ChildComp.Value.Dances.Length > 0 AndAlso ChildComp.Value.Dances.All(Function(d) LATIN_DANCES.Contains(d)) Then
                                             If ChildComp.Value.Round > MixedRound Then MixedRound = ChildComp.Value.Round
                                             Dim theseHeats As Integer = GetCompEntriesCountNoByes(Me, ChildComp.Key)
                                             If theseHeats > MixedHeats Then MixedHeats = theseHeats

@@ -193,6 +193,30 @@ Public Class TimetableTests
     End Sub
 
     <Fact>
+    Public Sub MixedStyleRunsABallroomAndALatinLineSizedByTheirDances()
+        Dim T = OpenTimetable()
+        Try
+            ' Each line is sized by the children whose dances are all of its style, in any order:
+            ' "TW" has 2 couples and "SC" 3; the child with no dances counts for neither.
+            Dim Mixed = Welvotix.DatastoreRoutines.AddNewCompetition(Nothing, "Mixed", 0, 0, "WTCS")
+            Welvotix.DatastoreRoutines.SetCompMixedStyle(Nothing, Mixed, True)
+            Welvotix.DatastoreRoutines.AddEntry(Nothing, Mixed, "601", "", False)
+            Dim Children = {"TW", "SC", ""}
+            For Child = 0 To 2
+                Dim Number = Welvotix.DatastoreRoutines.AddNewCompetition(Nothing, "Mixed " & Child, 0, Mixed, Children(Child))
+                For Entry = 1 To Child + 2
+                    Welvotix.DatastoreRoutines.AddEntry(Nothing, Number, CStr(600 + Entry), "", False)
+                Next
+            Next
+            T.CreateTimetable()
+            Assert.Equal("1:2:Str Final", Rounds(T, "Mixed Ballroom"))
+            Assert.Equal("1:3:Str Final", Rounds(T, "Mixed Latin"))
+        Finally
+            CloseTimetable(T)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub InsertedAndMovedRowsRetimeTheRunningOrder()
         Dim T = OpenTimetable()
         Try
