@@ -285,8 +285,8 @@ Public Class frmResultsReport
                             End If
 
                             ' An empty lineText means this competition adds nothing to the
-                            ' certificate. The printed flag is set here as the page is drawn, so a
-                            ' preview marks entries as printed just as a real print does.
+                            ' certificate. The printed flag is set here as the page is drawn, but
+                            ' not while a preview draws it.
                             If lineText.Length > 0 Then 'Entry got through at least one round of the competition
                                 'Print the competition name
                                 y += lineheight
@@ -297,7 +297,7 @@ Public Class frmResultsReport
                                 lineheight = e.Graphics.MeasureString(lineText, testfont).Height + 3
 
                                 'Mark the entry as having been printed
-                                Call SetCompEntryPrintedCertificate(Me, comp.Key, CurrentEntry, True)
+                                If Not PrintCertificate.PrintController.IsPreview Then Call SetCompEntryPrintedCertificate(Me, comp.Key, CurrentEntry, True)
                             End If
                         End If
                     End If

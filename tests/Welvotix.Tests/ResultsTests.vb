@@ -1,3 +1,5 @@
+Imports System.Drawing
+Imports System.Drawing.Printing
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
@@ -152,7 +154,7 @@ Public Class ResultsTests
     <Fact>
     Public Sub CertificatesListTheFinishedEntriesAndOpenTheirPreview()
         Dim Main As Welvotix.frmMain = StartMain()
-        FinishedFinal("Adult Waltz", {7, 3, 5})
+        Dim Comp As Integer = FinishedFinal("Adult Waltz", {7, 3, 5})
         Dim Listed As Integer() = Nothing, Previewed As Object = Nothing, Certificates As Object = Nothing
         Using New FormDriver(Sub(Open)
                                  If TypeOf Open Is PrintPreviewDialog Then
@@ -166,6 +168,14 @@ Public Class ResultsTests
                                          .chkAllNone.Checked = True
                                          .chkPreview.Checked = True
                                          .btnPrint.PerformClick()
+                                         ' The preview's page leaves its entry unprinted; the printer's page marks it.
+                                         For Each Controller As PrintController In {New PreviewPrintController, New StandardPrintController}
+                                             .PrintCertificate.PrintController = Controller
+                                             Using Page As New Bitmap(827, 1169), G = Graphics.FromImage(Page)
+                                                 Open.GetType.GetMethod("PrintReport_PrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                                                     Invoke(Open, {.PrintCertificate, New PrintPageEventArgs(G, New Rectangle(100, 100, 627, 969), New Rectangle(0, 0, 827, 1169), Nothing)})
+                                             End Using
+                                         Next
                                          .btnExit.PerformClick()
                                      End With
                                  End If
@@ -175,6 +185,7 @@ Public Class ResultsTests
         Assert.Equal({3, 5, 7}, Listed)
         Assert.NotNull(Previewed)
         Assert.Same(Certificates, Previewed)
+        Assert.Equal({False, True, False}, {3, 5, 7}.Select(Function(n) GetCompEntryPrintedCertificate(Nothing, Comp, n)))
     End Sub
 
 #Region "Helpers"
