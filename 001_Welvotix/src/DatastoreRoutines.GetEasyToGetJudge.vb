@@ -697,10 +697,10 @@ Partial Module DatastoreRoutines
 
     Public Function GetFTPRecallsPassword() As String
         If GetFTPRecallsAreUserDefined() Then
-            Return GetSetting("WelvotixDotNet", "FTPRecalls", "FtpPass", "")
+            Return UnprotectPassword(GetSetting("WelvotixDotNet", "FTPRecalls", "FtpPass", ""))
         Else
             ' The built-in password is kept encrypted and decrypted on each call. User-defined
-            ' passwords are returned exactly as stored.
+            ' passwords are kept protected for this Windows user.
             Return strDecrypt(Nothing, FTP_PASSWORD)
         End If
     End Function
@@ -738,9 +738,7 @@ Partial Module DatastoreRoutines
 
     Public Function GetFTPResultsPassword() As String
         If GetFTPResultsAreUserDefined() Then
-            ' The user-defined password is returned as stored, with no decryption, unlike the
-            ' built-in one.
-            Return GetSetting("WelvotixDotNet", "FTPResults", "FtpPass", "")
+            Return UnprotectPassword(GetSetting("WelvotixDotNet", "FTPResults", "FtpPass", ""))
         Else
             Return strDecrypt(Nothing, FTP_PASSWORD)
         End If

@@ -684,8 +684,8 @@ Partial Module DatastoreRoutines
 
     Public Sub SetFTPRecallsPassword(Pword As String)
 
-        ' The value is written exactly as passed.
-        SaveSetting("WelvotixDotNet", "FTPRecalls", "FtpPass", Pword)
+        ' The value is written protected for this Windows user.
+        SaveSetting("WelvotixDotNet", "FTPRecalls", "FtpPass", ProtectPassword(Pword))
 
     End Sub
 
@@ -715,7 +715,7 @@ Partial Module DatastoreRoutines
 
     Public Sub SetFTPResultsPassword(Pword As String)
 
-        SaveSetting("WelvotixDotNet", "FTPResults", "FtpPass", Pword)
+        SaveSetting("WelvotixDotNet", "FTPResults", "FtpPass", ProtectPassword(Pword))
 
     End Sub
 

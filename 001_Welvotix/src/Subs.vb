@@ -248,6 +248,26 @@ Module Subs
         Return New Rijndael().DecryptString128Bit(Text, ENCRYPTION_KEY)
     End Function
 
+    ''' <summary>
+    ''' A password the user typed, as it is kept in the registry: protected for this Windows user
+    ''' (DPAPI), so other users cannot read it.
+    ''' </summary>
+    Public Function ProtectPassword(Text As String) As String
+        Return Convert.ToBase64String(System.Security.Cryptography.ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(Text), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+    End Function
+
+    ''' <summary>
+    ''' The password ProtectPassword kept. One kept before passwords were protected is plain text,
+    ''' and is returned as it is.
+    ''' </summary>
+    Public Function UnprotectPassword(Stored As String) As String
+        Try
+            Return System.Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(Stored), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+        Catch ex As Exception
+            Return Stored
+        End Try
+    End Function
+
     Public Sub ShowHelp(FormName As Form, FileName As String)
         Try
             If Environment.OSVersion.Platform = PlatformID.Unix Then

@@ -60,7 +60,7 @@ Friend Class frmAdmin
                     FTPfolder = txtFTPfolder.Text
                     SaveSetting("WelvotixDotNet", "FTP", "FtpHost", FTPhost)
                     SaveSetting("WelvotixDotNet", "FTP", "FtpUser", FTPuser)
-                    SaveSetting("WelvotixDotNet", "FTP", "FtpPass", FTPpass)
+                    SaveSetting("WelvotixDotNet", "FTP", "FtpPass", ProtectPassword(FTPpass))
                     SaveSetting("WelvotixDotNet", "FTP", "FtpFolder", FTPfolder)
                 End If
             End If

@@ -18,6 +18,7 @@ Public Class OptionsTests
                                               Box(Of TextBox)(Open, "JudgeIPAddresses").Text = "127.0.0.5,127.0.0.6"
                                               Box(Of CheckBox)(Open, "FTPRecallsAreUserDefined").Checked = True
                                               Box(Of TextBox)(Open, "FTPRecallsFolder").Text = "/recalls"
+                                              Box(Of TextBox)(Open, "FTPRecallsPassword").Text = "pa55word"
                                               ShownHost = Box(Of TextBox)(Open, "FTPRecallsHost").Text
                                               CType(Open, Welvotix.frmOptions).btnSave.PerformClick()
                                           End Sub)
@@ -29,6 +30,9 @@ Public Class OptionsTests
         Assert.Equal("/recalls", GetFTPRecallsFolder())
         ' The FTP settings are saved together, so the host shown stays in force once they are the user's.
         Assert.Equal(ShownHost, GetFTPRecallsHost())
+        ' The password typed is kept in the registry, but not as plain text.
+        Assert.Equal("pa55word", GetFTPRecallsPassword())
+        Assert.DoesNotContain("pa55word", GetSetting("WelvotixDotNet", "FTPRecalls", "FtpPass"))
 
         ' The next start: copies come from the kept options, addresses from InitialiseOfficials.
         SetRecallCopies(1)
