@@ -160,7 +160,10 @@ Public Class ResultsTests
                                  If TypeOf Open Is PrintPreviewDialog Then
                                      ' Mono draws preview pages only when a printer is installed.
                                      Previewed = CType(Open, PrintPreviewDialog).Document
-                                     Open.Close()
+                                     ' Closed until it is gone: under Mono a close that comes before the dialog's loop starts is lost.
+                                     Dim Closer As New Timer With {.Interval = 100}
+                                     AddHandler Closer.Tick, Sub() If Open.Visible Then Open.Close() Else Closer.Stop()
+                                     Closer.Start()
                                  ElseIf TypeOf Open Is Welvotix.frmResultsReport Then
                                      With CType(Open, Welvotix.frmResultsReport)
                                          Listed = .dgvEntries.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("Entry_Number").Value)).ToArray()
